@@ -1,0 +1,240 @@
+Imports System.Xml
+Imports System.Web.Script.Serialization
+
+Partial Public NotInheritable Class MainForm2
+    Inherits System.Windows.Forms.Form
+
+    ''' <summary>
+    ''' Reuses an existing Document if one is already set. Load replaces its content with the file
+    ''' at Config.DataFilePath.
+    ''' </summary>
+    Private Sub LoadDocument()
+        Try
+            If Document Is Nothing Then Document = New XmlDocument()
+            Document.Load(Config.DataFilePath)
+        Catch ex As Exception
+            MsgBox("读取备份文件时出现问题：" & ex.Message, MsgBoxStyle.Critical, "警告")
+            Me.Dispose()
+        End Try
+
+        ' The list is filled through InvokeOnControl on this form rather than by a direct call.
+        InvokeOnControl(Me, New PopulateCallback(AddressOf PopulateList))
+    End Sub
+
+    ''' <summary>
+    ''' Fills one row per child of the document root. Each row has seven columns: the attribute
+    ''' text, two cells taken from the fetched page, the three quote values, and the node's first
+    ''' child text.
+    ''' </summary>
+    Private Sub PopulateList()
+        Dim pageDoc As Object
+        Dim item As ListViewItem
+        Dim values As List(Of String)
+        Dim quote As FundQuote
+        Dim rateText As String
+        Dim dateText As String
+        Dim node As XmlNode
+        Dim quoteText As String
+        Dim pageRequest As Object
+        Dim quoteRequest As Object
+        Dim index As Integer
+        Dim pageText As Object
+        Dim root As XmlElement
+        Dim firstCell As String
+        Dim writeArgs As Object()
+        Dim writeCopyBack As Boolean()
+
+        ' The flag stays True and the four controls stay disabled until every node has produced a
+        ' row. See the count check at the end.
+        _isClosing = True
+        SetControlEnabled(ReadShadowValue(Me), False)
+        SetControlEnabled(ReadBorderValue(Me), False)
+        SetControlEnabled(ReadPaddingValue(Me), False)
+        SetControlEnabled(ReadMarginValue(Me), False)
+        ClearItems(GetListViewItems(ReadListItems(Me)))
+        SetListOption(ReadListItems(Me), Nothing)
+
+        ' Header indices 0 to 6 match the seven cells each row gets below. Adding a cell needs a
+        ' header here too.
+        SetColumnText(GetColumnAt(GetColumns(ReadListItems(Me)), 0), StringTable.GetString(342392431))
+        SetColumnText(GetColumnAt(GetColumns(ReadListItems(Me)), 1), StringTable.GetString(342392484))
+        SetColumnText(GetColumnAt(GetColumns(ReadListItems(Me)), 2), StringTable.GetString(342392503))
+        SetColumnText(GetColumnAt(GetColumns(ReadListItems(Me)), 3), StringTable.GetString(342392542))
+        SetColumnText(GetColumnAt(GetColumns(ReadListItems(Me)), 4), StringTable.GetString(342392401))
+        SetColumnText(GetColumnAt(GetColumns(ReadListItems(Me)), 5), StringTable.GetString(342392390))
+        SetColumnText(GetColumnAt(GetColumns(ReadListItems(Me)), 6), StringTable.GetString(342392416))
+
+        _isBusy = False
+        SetListState(ReadListItems(Me), True)
+
+        root = CType(GetDocumentRoot(Document), XmlElement)
+        _itemNodes = CType(GetChildNodes(root), XmlNodeList)
+
+        For Each node In _itemNodes
+            ' New request and document objects are made for every node, so no response text
+            ' carries over between rows.
+            pageDoc = CreateObject(StringTable.GetString(342391336), String.Empty)
+            pageRequest = CreateObject(StringTable.GetString(342391085), String.Empty)
+            LateSetMember(pageDoc, Nothing, StringTable.GetString(342391832), New Object() {StringTable.GetString(342391849)}, Nothing, Nothing)
+            ' Only the first six characters of the attribute are put into the address. The quote
+            ' request below uses the same six.
+            LateCallMember(pageRequest, Nothing, StringTable.GetString(342392189), New Object() {StringTable.GetString(342392072), JoinText(StringTable.GetString(342391253), SubText(GetValue(GetAttribute(GetAttributes(node), StringTable.GetString(342391290))), 0, 6), StringTable.GetString(342391173)), True}, Nothing, Nothing, Nothing, True)
+            LateCallMember(pageRequest, Nothing, StringTable.GetString(342391947), New Object(0) {}, Nothing, Nothing, Nothing, True)
+            ' Polls until the state value reaches 4. ProcessMessages keeps the window responding
+            ' meanwhile. The wait has no timeout, so a request that never reaches 4 stalls the
+            ' loop.
+            Do While LateGetMember(pageRequest, Nothing, StringTable.GetString(342392302), New Object() {}, Nothing, Nothing, Nothing) <> 4
+                ProcessMessages()
+            Loop
+
+            pageText = LateGetMember(pageRequest, Nothing, StringTable.GetString(342392247), New Object() {}, Nothing, Nothing, Nothing)
+            ' An empty response is not written, so pageDoc stays empty for this node.
+            If pageText <> String.Empty Then
+                writeArgs = New Object() {pageText}
+                writeCopyBack = New Boolean() {True}
+                LateCallMember(pageDoc, Nothing, StringTable.GetString(342391162), writeArgs, Nothing, Nothing, writeCopyBack, True)
+                ' Picks up the argument if the late-bound call passed back a changed value.
+                If writeCopyBack(0) Then pageText = writeArgs(0)
+            End If
+
+            quoteRequest = CreateObject(StringTable.GetString(342391085), String.Empty)
+            LateCallMember(quoteRequest, Nothing, StringTable.GetString(342392189), New Object() {StringTable.GetString(342392072), JoinText(StringTable.GetString(342391109), SubText(GetValue(GetAttribute(GetAttributes(node), StringTable.GetString(342391290))), 0, 6), StringTable.GetString(342391148)), True}, Nothing, Nothing, Nothing, True)
+            LateCallMember(quoteRequest, Nothing, StringTable.GetString(342391947), New Object(0) {}, Nothing, Nothing, Nothing, True)
+            Do While LateGetMember(quoteRequest, Nothing, StringTable.GetString(342392302), New Object() {}, Nothing, Nothing, Nothing) <> 4
+                ProcessMessages()
+            Loop
+
+            quoteText = LateGetMember(quoteRequest, Nothing, StringTable.GetString(342392247), New Object() {}, Nothing, Nothing, Nothing).ToString()
+            quote = New FundQuote()
+            values = New List(Of String)()
+
+            ' Quote text of 10 characters or fewer counts as no quote. The row then gets three
+            ' placeholder cells instead.
+            If TextLength(quoteText) > 10 Then
+                ' Which page element holds the date depends on element 4: index 8 if it matches,
+                ' otherwise index 7.
+                If MatchText(LateGetMember(LateGetIndex(LateGetMember(pageDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391055)}, Nothing, Nothing, Nothing), New Object() {4}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString(), StringTable.GetString(342391060)) Then
+                    ' Drops the first 6 characters and the last one. For example, 17 characters
+                    ' leave the 10 from position 6.
+                    dateText = CStr(SubText(LateGetMember(LateGetIndex(LateGetMember(pageDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391417)}, Nothing, Nothing, Nothing), New Object() {8}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString(), 6, TextLength(LateGetMember(LateGetIndex(LateGetMember(pageDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391417)}, Nothing, Nothing, Nothing), New Object() {8}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString()) - 7))
+                Else
+                    dateText = CStr(SubText(LateGetMember(LateGetIndex(LateGetMember(pageDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391417)}, Nothing, Nothing, Nothing), New Object() {7}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString(), 6, TextLength(LateGetMember(LateGetIndex(LateGetMember(pageDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391417)}, Nothing, Nothing, Nothing), New Object() {7}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString()) - 7))
+                End If
+
+                ' Drops the first 8 and the last 2 characters before parsing. For example, 30
+                ' characters leave the 20 from position 8. The length check above keeps the count
+                ' positive.
+                quoteText = CStr(SubText(ToTextValue(quoteText), 8, TextLength(ToTextValue(quoteText)) - 10))
+                Dim serializer As New JavaScriptSerializer()
+                quote = serializer.Deserialize(Of FundQuote)(quoteText)
+
+                ' Both branches add exactly three values, so values(0) to values(2) below always
+                ' exist.
+                If MatchText(quote.gszzl, StringTable.GetString(342391328)) Then
+                    values.Add(quote.gsz)
+                    values.Add(quote.gszzl & StringTable.GetString(342392239))
+                    values.Add(quote.gztime)
+                Else
+                    values.Add(quote.gsz)
+                    ' Prefix and suffix are added only when the text does not match the pattern
+                    ' checked above.
+                    values.Add(CStr(JoinText(StringTable.GetString(342391939), quote.gszzl, StringTable.GetString(342392239))))
+                    values.Add(quote.gztime)
+                End If
+            Else
+                If MatchText(LateGetMember(LateGetIndex(LateGetMember(pageDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391055)}, Nothing, Nothing, Nothing), New Object() {4}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString(), StringTable.GetString(342391060)) Then
+                    dateText = CStr(SubText(LateGetMember(LateGetIndex(LateGetMember(pageDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391417)}, Nothing, Nothing, Nothing), New Object() {8}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString(), 6, TextLength(LateGetMember(LateGetIndex(LateGetMember(pageDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391417)}, Nothing, Nothing, Nothing), New Object() {8}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString()) - 7))
+                Else
+                    dateText = CStr(SubText(LateGetMember(LateGetIndex(LateGetMember(pageDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391417)}, Nothing, Nothing, Nothing), New Object() {7}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString(), 6, TextLength(LateGetMember(LateGetIndex(LateGetMember(pageDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391417)}, Nothing, Nothing, Nothing), New Object() {7}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString()) - 7))
+                End If
+
+                ' Same three-value count as the quote branch, so the cell indices below stay
+                ' valid.
+                values.Add(StringTable.GetString(342391355))
+                values.Add(StringTable.GetString(342391355))
+                values.Add(StringTable.GetString(342391355))
+            End If
+
+            item = New ListViewItem(CStr(GetValue(GetAttribute(GetAttributes(node), StringTable.GetString(342391290)))))
+            SetItemStyle(item, False)
+
+            firstCell = CStr(ToPlainText(LateGetMember(LateGetIndex(LateGetMember(pageDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {1}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing)))
+            AddSubItem(GetSubItems(item), firstCell)
+
+            rateText = CStr(ToPlainText(LateGetMember(LateGetIndex(LateGetMember(pageDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {14}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing)))
+            ' The separator placed between the date and element 14 depends on whether element 14
+            ' matches the pattern.
+            If MatchText(rateText, StringTable.GetString(342391328)) Then
+                rateText = CStr(ToPlainText(AppendText(AppendText(AppendText(AppendText(AppendText(LateGetMember(LateGetIndex(LateGetMember(pageDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {12}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing), StringTable.GetString(342391196)), dateText), StringTable.GetString(342392230)), LateGetMember(LateGetIndex(LateGetMember(pageDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {14}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing)), StringTable.GetString(342391218))))
+            Else
+                rateText = CStr(ToPlainText(AppendText(AppendText(AppendText(AppendText(AppendText(LateGetMember(LateGetIndex(LateGetMember(pageDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {12}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing), StringTable.GetString(342391196)), dateText), StringTable.GetString(342390957)), LateGetMember(LateGetIndex(LateGetMember(pageDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {14}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing)), StringTable.GetString(342391218))))
+            End If
+            AddSubItem(GetSubItems(item), rateText)
+
+            AddSubItem(GetSubItems(item), values(0))
+            AddSubItem(GetSubItems(item), values(1))
+            AddSubItem(GetSubItems(item), values(2))
+
+            ' Nodes with no children get a placeholder in the last column.
+            If GetNodeAt(GetChildNodes(node), 0) IsNot Nothing Then
+                AddSubItem(GetSubItems(item), GetInnerText(GetNodeAt(GetChildNodes(node), 0)))
+            Else
+                AddSubItem(GetSubItems(item), StringTable.GetString(342391046))
+            End If
+
+            ' Cell 2 is rateText, because cell 0 is the item text and cell 1 is firstCell.
+            If MatchText(rateText, StringTable.GetString(342391939)) Then
+                SetSubItemForeColor(GetSubItemAt(GetSubItems(item), 2), GetRedColor())
+            Else
+                SetSubItemForeColor(GetSubItemAt(GetSubItems(item), 2), GetGreenColor())
+            End If
+
+            ' Cells 3 and 4 are values(0) and values(1). If neither pattern matches, they keep the
+            ' default colour.
+            If MatchText(values(1), StringTable.GetString(342391939)) Then
+                SetSubItemForeColor(GetSubItemAt(GetSubItems(item), 3), GetRedColor())
+                SetSubItemForeColor(GetSubItemAt(GetSubItems(item), 4), GetRedColor())
+            ElseIf MatchText(values(1), StringTable.GetString(342391328)) Then
+                SetSubItemForeColor(GetSubItemAt(GetSubItems(item), 3), GetGreenColor())
+                SetSubItemForeColor(GetSubItemAt(GetSubItems(item), 4), GetGreenColor())
+            End If
+
+            ' The count is taken before this row is added, so rows at zero-based indices 0, 2, 4
+            ' and so on are shaded.
+            If GetItemCount(GetListViewItems(ReadListItems(Me))) Mod 2 = 0 Then
+                For index = 0 To GetSubItemCount(GetSubItems(item)) - 1
+                    SetSubItemBackColor(GetSubItemAt(GetSubItems(item), index), MakeColor(245, 245, 245))
+                Next
+            End If
+
+            AddItem(GetListViewItems(ReadListItems(Me)), item)
+            ' Scrolls to each row as it is added, so progress stays visible.
+            RevealItem(GetItemAt(GetListViewItems(ReadListItems(Me)), GetItemCount(GetListViewItems(ReadListItems(Me))) - 1))
+        Next
+
+        ' Reveals the row at index Mode once, then resets Mode to -1 so it is not applied again.
+        ' Both conditions are evaluated because And does not short-circuit.
+        If Mode > -1 And GetItemCount(GetListViewItems(ReadListItems(Me))) > Mode Then
+            RevealItem(GetItemAt(GetListViewItems(ReadListItems(Me)), Mode))
+            Mode = -1
+        End If
+
+        ' Leaves the controls disabled and the flag set if any node failed to add a row.
+        If GetItemCount(GetListViewItems(ReadListItems(Me))) <> GetNodeCount(_itemNodes) Then
+            Return
+        End If
+
+        SetControlEnabled(ReadShadowValue(Me), True)
+        SetControlEnabled(ReadBorderValue(Me), True)
+        SetControlEnabled(ReadPaddingValue(Me), True)
+        SetControlEnabled(ReadMarginValue(Me), True)
+        _isClosing = False
+    End Sub
+
+    ''' <summary>
+    ''' Passes BuildReport to InvokeOnControl on this form.
+    ''' </summary>
+    Private Sub AttachHandler()
+        InvokeOnControl(Me, New CompletionCallback(AddressOf BuildReport))
+    End Sub
+End Class

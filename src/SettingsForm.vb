@@ -1,0 +1,50 @@
+Public Class SettingsForm
+    Public Message As String
+
+    Public Sub New()
+        InitializeComponent()
+        AddHandler OkButton.Click, AddressOf OkButton_Click
+    End Sub
+
+    Private Sub LabelComponents_Resize(sender As Object, e As EventArgs) Handles MyBase.Load
+        CambiarTamanioLetra()
+
+    End Sub
+    Private Sub CambiarTamanioLetra()
+        If MainForm2._scaleFactor <= 1 Then
+            Me.Font = New Font("Open Sans", MainForm2.RefreshInterval)
+            ' Reads Me.Font.Size, so the form font must be set first.
+            NumericInput.Font = New Font("Open Sans", Me.Font.Size)
+            ValueTextBox.Font = New Font("Open Sans", Me.Font.Size)
+        Else
+            ' Divisors stay above 0.7 since this branch needs a factor over 1. Example: interval
+            ' 12, factor 1.5 gives 10 pt, inputs 10/1.1 ≈ 9.1 pt.
+            Me.Font = New Font("Open Sans", (MainForm2.RefreshInterval / (MainForm2._scaleFactor - 0.3)))
+            NumericInput.Font = New Font("Open Sans", Me.Font.Size / (MainForm2._scaleFactor - 0.4))
+            ValueTextBox.Font = New Font("Open Sans", Me.Font.Size / (MainForm2._scaleFactor - 0.4))
+        End If
+    End Sub
+
+    Private Sub Validar_Num(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles NumericInput.KeyPress
+
+        If Char.IsDigit(e.KeyChar) Or e.KeyChar = "." Or e.KeyChar = ControlChars.Back Then
+            ' Allows one decimal point; a second "." is dropped.
+            If e.KeyChar = "." And InStr(CStr(DirectCast(sender, TextBox).Text), ".") > 0 Then
+                e.Handled = True
+            Else
+                e.Handled = False
+            End If
+        Else
+            e.Handled = True
+
+        End If
+    End Sub
+
+    Private Sub cancelarButton_Click(sender As Object, e As EventArgs) Handles CancelButton.Click
+        ' Cleared before closing so a cancelled dialog leaves no value.
+        ValueTextBox.Text = String.Empty
+        ValueTextBox.Focus()
+        Me.Close()
+
+    End Sub
+End Class
