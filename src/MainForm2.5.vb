@@ -232,9 +232,9 @@ Partial Public NotInheritable Class MainForm2
     End Sub
 
     ''' <summary>
-    ''' Passes BuildReport to InvokeOnControl on this form.
+    ''' Passes RefreshQuotes to InvokeOnControl on this form.
     ''' </summary>
     Private Sub AttachHandler()
-        InvokeOnControl(Me, New CompletionCallback(AddressOf BuildReport))
+        InvokeOnControl(Me, New CompletionCallback(AddressOf RefreshQuotes))
     End Sub
 End Class

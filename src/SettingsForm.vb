@@ -40,6 +40,25 @@ Public Class SettingsForm
         End If
     End Sub
 
+    ''' <summary>
+    ''' Writes the text back as the first child text of the watch-list entry whose code is Message,
+    ''' saves the watch list, refreshes it and closes.
+    ''' </summary>
+    Private Sub OkButton_Click(sender As Object, e As EventArgs)
+        For Each node As Xml.XmlNode In MainForm2.Document.DocumentElement.ChildNodes
+            If node.Attributes(StringTable.GetString(342391290)).Value = Message Then
+                If node.FirstChild Is Nothing Then
+                    node.InnerText = ValueTextBox.Text
+                Else
+                    node.FirstChild.InnerText = ValueTextBox.Text
+                End If
+            End If
+        Next
+        MainForm2.Document.Save(MainForm2.Config.XmlPath)
+        MainForm2.btnRefresh.PerformClick()
+        Me.Close()
+    End Sub
+
     Private Sub cancelarButton_Click(sender As Object, e As EventArgs) Handles CancelButton.Click
         ' Cleared before closing so a cancelled dialog leaves no value.
         ValueTextBox.Text = String.Empty
