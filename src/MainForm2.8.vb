@@ -6,7 +6,7 @@ Partial Public NotInheritable Class MainForm2
     ''' <summary>
     ''' Never sets e.Cancel, so saving settings never stops the window from closing.
     ''' </summary>
-    Private Sub SaveBounds(sender As Object, e As System.ComponentModel.CancelEventArgs)
+    Private Sub SaveBounds(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles MyBase.FormClosing
         Dim columnWidths As String
         Dim itemWidths As String
 
@@ -40,7 +40,7 @@ Partial Public NotInheritable Class MainForm2
         ResolveValue(StringTable.wl(342392823), StringTable.wl(342392275), itemWidths)
     End Sub
 
-    Private Sub OnFormLoad(sender As Object, e As System.EventArgs)
+    Private Sub OnFormLoad(sender As Object, e As System.EventArgs) Handles MyBase.FormClosed
         ExitApplication(0)
     End Sub
 

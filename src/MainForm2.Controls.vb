@@ -1,8 +1,9 @@
 Partial Public NotInheritable Class MainForm2
     Inherits System.Windows.Forms.Form
 
-    ' InitializeComponent stores each control through its Arrange call, and the rest of the form
-    ' reads it back through the matching Read or Get call.
+    ' InitializeComponent stores each control through its Arrange call, which also wires the
+    ' control's handler, and the rest of the form reads it back through the matching Read or Get
+    ' call.
 
     Private Shared Sub ArrangePanel(form As MainForm2, control As Panel)
         form.HeaderPanel = control
@@ -150,6 +151,7 @@ Partial Public NotInheritable Class MainForm2
 
     Private Shared Sub ArrangeButtonQuaternary(form As MainForm2, control As Button)
         form._removeLeftButton = control
+        AddHandler control.Click, AddressOf form.SaveSelectedEntries
     End Sub
 
     Private Shared Function ReadHeaderRow(form As MainForm2) As Button
@@ -182,6 +184,7 @@ Partial Public NotInheritable Class MainForm2
 
     Private Shared Sub ArrangeButtonInner(form As MainForm2, control As Button)
         form._runButton = control
+        AddHandler control.Click, AddressOf form.StartRefresh
     End Sub
 
     Private Shared Function ReadColumnValue(form As MainForm2) As Button
@@ -190,6 +193,7 @@ Partial Public NotInheritable Class MainForm2
 
     Private Shared Sub ArrangeListViewInner(form As MainForm2, control As ListView)
         form._leftList = control
+        AddHandler control.MouseDown, AddressOf form.SecondaryList_MouseDown
     End Sub
 
     Private Shared Function ReadToolTipText(form As MainForm2) As ListView
@@ -222,6 +226,7 @@ Partial Public NotInheritable Class MainForm2
 
     Private Shared Sub ArrangeButtonOuter(form As MainForm2, control As Button)
         form._browseButton = control
+        AddHandler control.Click, AddressOf form.ShowEntryDetails
     End Sub
 
     Private Shared Function ReadAnchorValue(form As MainForm2) As Button
@@ -230,6 +235,7 @@ Partial Public NotInheritable Class MainForm2
 
     Private Shared Sub ArrangeButtonEdge(form As MainForm2, control As Button)
         form._addMiddleButton = control
+        AddHandler control.Click, AddressOf form.ReloadEntryList
     End Sub
 
     Private Shared Function ReadTabValue(form As MainForm2) As Button
@@ -238,6 +244,7 @@ Partial Public NotInheritable Class MainForm2
 
     Private Shared Sub ArrangeButtonCorner(form As MainForm2, control As Button)
         form._configureButton = control
+        AddHandler control.Click, AddressOf form.ProcessEntryUpdates
     End Sub
 
     Private Shared Function ReadDockValue(form As MainForm2) As Button
@@ -246,6 +253,7 @@ Partial Public NotInheritable Class MainForm2
 
     Private Shared Sub ArrangeButtonBase(form As MainForm2, control As Button)
         form._removeMiddleButton = control
+        AddHandler control.Click, AddressOf form.RefreshSelectionState
     End Sub
 
     Private Shared Function ReadShadowValue(form As MainForm2) As Button
@@ -254,6 +262,7 @@ Partial Public NotInheritable Class MainForm2
 
     Private Shared Sub ArrangeButtonLower(form As MainForm2, control As Button)
         form._moveUpMiddleButton = control
+        AddHandler control.Click, AddressOf form.ToggleEntryStatus
     End Sub
 
     Private Shared Function ReadBorderValue(form As MainForm2) As Button
@@ -262,6 +271,7 @@ Partial Public NotInheritable Class MainForm2
 
     Private Shared Sub ArrangeButtonUpper(form As MainForm2, control As Button)
         form._moveDownMiddleButton = control
+        AddHandler control.Click, AddressOf form.ApplyEntryChanges
     End Sub
 
     Private Shared Function ReadPaddingValue(form As MainForm2) As Button
@@ -270,6 +280,7 @@ Partial Public NotInheritable Class MainForm2
 
     Private Shared Sub ArrangeButtonMiddle(form As MainForm2, control As Button)
         form._stopButton = control
+        AddHandler control.Click, AddressOf form.StopWorkerThreads
     End Sub
 
     Private Shared Function ReadMarginValue(form As MainForm2) As Button
@@ -278,6 +289,7 @@ Partial Public NotInheritable Class MainForm2
 
     Private Shared Sub ArrangeListViewOuter(form As MainForm2, control As ListView)
         form._middleList = control
+        AddHandler control.MouseDown, AddressOf form.QuoteList_MouseDown
     End Sub
 
     Private Shared Function ReadListItems(form As MainForm2) As ListView
@@ -310,6 +322,7 @@ Partial Public NotInheritable Class MainForm2
 
     Private Shared Sub ArrangeCheckBox(form As MainForm2, control As CheckBox)
         form.ApplyCheck = control
+        AddHandler control.Click, AddressOf form.BuildReportText
     End Sub
 
     Private Shared Function ReadSourcePath(form As MainForm2) As CheckBox
@@ -318,6 +331,7 @@ Partial Public NotInheritable Class MainForm2
 
     Private Shared Sub ArrangeComboBox(form As MainForm2, control As ComboBox)
         form.SourceCombo = control
+        AddHandler control.SelectionChangeCommitted, AddressOf form.RunTimedCheck
     End Sub
 
     Private Shared Function ReadFileName(form As MainForm2) As ComboBox
@@ -334,6 +348,7 @@ Partial Public NotInheritable Class MainForm2
 
     Private Shared Sub ArrangeButtonTimer(form As MainForm2, control As Button)
         form.ResetButton = control
+        AddHandler control.Click, AddressOf form.RunStartupSequence
     End Sub
 
     Private Shared Function GetDesignerResourceB(form As MainForm2) As Button
@@ -342,6 +357,7 @@ Partial Public NotInheritable Class MainForm2
 
     Private Shared Sub ArrangeComboBoxInner(form As MainForm2, control As ComboBox)
         form.ModeCombo = control
+        AddHandler control.SelectionChangeCommitted, AddressOf form.ManageWorkerThreads
     End Sub
 
     Private Shared Function ReadFooterText(form As MainForm2) As ComboBox
@@ -358,6 +374,7 @@ Partial Public NotInheritable Class MainForm2
 
     Private Shared Sub ArrangeComboBoxOuter(form As MainForm2, control As ComboBox)
         form.TargetCombo = control
+        AddHandler control.SelectionChangeCommitted, AddressOf form.RunTimedRefresh
     End Sub
 
     Private Shared Function ReadTargetPath(form As MainForm2) As ComboBox
@@ -374,6 +391,7 @@ Partial Public NotInheritable Class MainForm2
 
     Private Shared Sub ArrangeCheckBoxOuter(form As MainForm2, control As CheckBox)
         form.VerboseCheck = control
+        AddHandler control.Click, AddressOf form.SaveWindowSize
     End Sub
 
     Private Shared Function ReadHeaderText(form As MainForm2) As CheckBox
@@ -382,6 +400,7 @@ Partial Public NotInheritable Class MainForm2
 
     Private Shared Sub ArrangeCheckBoxInner(form As MainForm2, control As CheckBox)
         form.EnableCheck = control
+        AddHandler control.Click, AddressOf form.ExportEntriesToFile
     End Sub
 
     Private Shared Function ReadStatusLabel(form As MainForm2) As CheckBox
@@ -390,6 +409,7 @@ Partial Public NotInheritable Class MainForm2
 
     Private Shared Sub ArrangeTimerOuter(form As MainForm2, control As System.Windows.Forms.Timer)
         form.RefreshTimer = control
+        AddHandler control.Tick, AddressOf form.OnRefresh
     End Sub
 
     Private Shared Function ReadIntervalText(form As MainForm2) As System.Windows.Forms.Timer
@@ -398,6 +418,7 @@ Partial Public NotInheritable Class MainForm2
 
     Private Shared Sub ArrangeTimerInner(form As MainForm2, control As System.Windows.Forms.Timer)
         form.PollTimer = control
+        AddHandler control.Tick, AddressOf form.OnMonitorTick
     End Sub
 
     Private Shared Function ReadTimerTag(form As MainForm2) As System.Windows.Forms.Timer

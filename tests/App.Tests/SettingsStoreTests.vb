@@ -1,5 +1,7 @@
 Imports System.Reflection
 
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' The settings store that every setting of MainForm2 rests on: its own ResolveValue writes a key
 ''' and FormatText reads it, both through TextParser, in the INI file the program names.
@@ -12,6 +14,11 @@ Public Class SettingsStoreTests
     Friend Shared Function Run(form As MainForm2, name As String, ParamArray arguments As Object()) As Object
         Return GetType(MainForm2).GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(form, arguments)
     End Function
+
+    ''' <summary>Raises a control's Click as a person's click does.</summary>
+    Friend Shared Sub Click(control As Control)
+        GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(control, {EventArgs.Empty})
+    End Sub
 
     <Fact>
     Public Sub MissingFileAndMissingKeyReadAsEmpty()

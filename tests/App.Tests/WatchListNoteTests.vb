@@ -1,0 +1,28 @@
+Imports System.Xml
+
+''' <summary>
+''' SettingsForm's OK saves the watch list that MainForm2 holds into the file MainForm2 loads it
+''' from. (Entries are found by a hidden attribute name, which no XML name can be, so the test's
+''' watch list has none.)
+''' </summary>
+Public Class WatchListNoteTests
+
+    <Fact>
+    Public Sub OkSavesTheWatchListToTheFileItIsLoadedFrom()
+        Dim main As MainForm2 = FormHelpers.GetForms().MainForm2
+        Dim file As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString() & ".xml")
+        main.Config.XmlPath = file
+        main.Document = New XmlDocument()
+        main.Document.LoadXml("<appControl />")
+        Using dialog As New SettingsForm()
+            dialog.Message = "000001"
+            dialog.ValueTextBox.Text = "watch"
+            SettingsStoreTests.Click(dialog.OkButton)
+        End Using
+        Assert.Equal(file, main.Config.DataFilePath)
+        Dim saved As New XmlDocument()
+        saved.Load(file)
+        Assert.Equal("appControl", saved.DocumentElement.Name)
+    End Sub
+
+End Class
