@@ -24,11 +24,6 @@ Public Class XmlHttp
     Public Sub send(Optional body As Object = Nothing)
         Dim request As HttpWebRequest = CType(WebRequest.Create(_url), HttpWebRequest)
         request.Method = _method
-        If body IsNot Nothing Then
-            Using writer As New StreamWriter(request.GetRequestStream())
-                writer.Write(body)
-            End Using
-        End If
         Dim response As HttpWebResponse
         Try
             response = CType(request.GetResponse(), HttpWebResponse)
