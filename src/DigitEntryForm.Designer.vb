@@ -144,6 +144,7 @@ Partial Class DigitEntryForm
         '
         'ClearButton
         '
+        Me.ClearButton.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.ClearButton.Location = New System.Drawing.Point(258, 3)
         Me.ClearButton.Name = "ClearButton"
         Me.ClearButton.Size = New System.Drawing.Size(90, 35)

@@ -193,9 +193,9 @@ Module FormHelpers
         Return AsText(text)
     End Function
 
-    ''' <summary>String.Substring: start is 0-based.</summary>
+    ''' <summary>Mid with a 0-based start: a shorter text gives what it holds.</summary>
     Function SubstringOf(text As String, start As Integer, length As Integer) As String
-        Return text.Substring(start, length)
+        Return Mid(text, start + 1, length)
     End Function
 
     Function TakeSubstring(text As String, start As Integer, length As Integer) As String

@@ -34,11 +34,11 @@ Public NotInheritable Class MainForm
     End Sub
 
     Private Sub btn_Create_Click(sender As Object, e As EventArgs) Handles btnCreate.Click
+        Dim xlApp As Object = Nothing
 
         Try
             ' True once a file is picked; an unset Nothing also equals String.Empty in VB.
             If strXMLBook = String.Empty = False Then
-                Dim xlApp As Object
                 Dim xlWorkBook As Object
                 Dim xlWorkSheet As Object
 
@@ -84,7 +84,7 @@ Public NotInheritable Class MainForm
                         Dim xnDB_List As XmlNodeList = root.ChildNodes
                         ' A value equal to its own row number is skipped, since that value marks a
                         ' rejected row.
-                        If lstWorksheetName(0) = lst_scheNum = False And lstWorksheetName(0) = 0 = False Then
+                        If lstWorksheetName(0) = CStr(lst_scheNum) = False And lstWorksheetName(0) = "0" = False Then
                             Dim htmlDoc As Object = CreateObject("htmlfile")
                             Dim xmlHttp As Object = CreateObject("MSXML2.XMLHTTP")
                             htmlDoc.designMode = "on"
@@ -99,7 +99,7 @@ Public NotInheritable Class MainForm
                             ' Only a 404 status counts as not found; any other status goes on to
                             ' read the page cells.
                             If xmlHttp.status <> "404" Then
-                                If htmlDoc.getElementsByTagName("td")(10).innerText.ToString.Contains("Not Found") Then
+                                If htmlDoc.getElementsByTagName("td")(10) Is Nothing OrElse htmlDoc.getElementsByTagName("td")(10).innerText.ToString.Contains("Not Found") Then
                                     MsgBox("The CurrentDay is " & lst_scheNum & ". Schedule " & lstWorksheetName(0) & " could not be created, please check the worksheet column number. " +
                                            "Daytype should start in column 2, Schedule  days should start in column 3." + vbNewLine + vbNewLine +
                                            "Schedule could not be created.", MsgBoxStyle.Exclamation, "Schedule Generator")
@@ -113,19 +113,19 @@ Public NotInheritable Class MainForm
                                     lstWorksheetName(0) = lst_scheNum
                                 End If
 
-                                'count the entries that already have this name
+                                'count the entries that already have this name or this name and a suffix
                                 Dim intCount As Integer = 0
                                 If xnDB_List.Count > 0 Then
                                     For Each xnNode As XmlNode In xnDB_List
                                         ' Every existing entry must carry a name attribute, or
                                         ' this throws into the Catch below.
-                                        If xnNode.Attributes("name").Value = lstWorksheetName(0) Then
+                                        If xnNode.Attributes("name").Value = lstWorksheetName(0) OrElse xnNode.Attributes("name").Value.StartsWith(lstWorksheetName(0) & "_") Then
                                             intCount += 1
                                         End If
                                     Next
                                 End If
 
-                                If lstWorksheetName(0) <> lst_scheNum Then
+                                If lstWorksheetName(0) <> CStr(lst_scheNum) Then
                                     If intCount > 0 Then
                                         ' One existing "A" gives "A_2"; two give "A_3".
                                         lstWorksheetName(0) = lstWorksheetName(0) & "_" & (intCount + 1)
@@ -181,6 +181,7 @@ Public NotInheritable Class MainForm
 
 
         Catch ex As Exception
+            If xlApp IsNot Nothing Then xlApp.Quit()
             ' Selection is reset, so the user must pick the file again after an error.
             chk_CleanFile.Checked = False
             strXMLBook = String.Empty

@@ -15,6 +15,7 @@ Partial Public NotInheritable Class MainForm2
         Catch ex As Exception
             MsgBox("读取备份文件时出现问题：" & ex.Message, MsgBoxStyle.Critical, "警告")
             Me.Dispose()
+            Return
         End Try
 
         ' The list is filled through InvokeOnControl on this form rather than by a direct call.
@@ -88,13 +89,15 @@ Partial Public NotInheritable Class MainForm2
             Loop
 
             pageText = LateGetMember(pageRequest, Nothing, StringTable.GetString(342392247), New Object() {}, Nothing, Nothing, Nothing)
-            ' An empty response is not written, so pageDoc stays empty for this node.
+            ' An empty response leaves no page to read, so this node gets no row.
             If pageText <> String.Empty Then
                 writeArgs = New Object() {pageText}
                 writeCopyBack = New Boolean() {True}
                 LateCallMember(pageDoc, Nothing, StringTable.GetString(342391162), writeArgs, Nothing, Nothing, writeCopyBack, True)
                 ' Picks up the argument if the late-bound call passed back a changed value.
                 If writeCopyBack(0) Then pageText = writeArgs(0)
+            Else
+                Continue For
             End If
 
             quoteRequest = CreateObject(StringTable.GetString(342391085), String.Empty)

@@ -37,6 +37,8 @@ Partial Public NotInheritable Class MainForm2
                 If copyBack(0) Then
                     scriptText = CopyObjectValue(callArgs(0))
                 End If
+            Else
+                Continue For
             End If
 
             quoteRequest = CopyObjectValue(CreateComObject(StringTable.wl(342391085), String.Empty))

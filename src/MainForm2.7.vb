@@ -14,7 +14,10 @@ Partial Public NotInheritable Class MainForm2
             Return
         End If
         ' The first selected index is captured before any entry is removed.
-        Mode = GetIndexAt(GetSelectedIndices(ReadToolTipText(Me)), 0)
+        Try
+            Mode = GetIndexAt(GetSelectedIndices(ReadToolTipText(Me)), 0)
+        Catch ex As Exception
+        End Try
         Try
             For Each item As ListViewItem In GetSelectedItems(ReadToolTipText(Me))
                 Dim root As Object = GetDocumentElement(SettingsDocument)
@@ -121,6 +124,9 @@ Partial Public NotInheritable Class MainForm2
     End Sub
 
     Private Sub ShowEntryDetails(ByVal sender As Object, ByVal e As EventArgs)
+        If GetFocusedItem(ReadListItems(Me)) Is Nothing Then
+            Return
+        End If
         ' Only the first six characters of column 0 go into the link.
         OpenLink(ConcatText(StringTable.Lookup(342391253), SubstringOf(GetSubItemText(GetSubItemAt(GetSubItems(GetFocusedItem(ReadListItems(Me))), 0)), 0, 6), StringTable.Lookup(342391173)))
     End Sub

@@ -47,6 +47,7 @@ Partial Public NotInheritable Class MainForm2
     <System.Diagnostics.DebuggerNonUserCode()>
     Protected Overrides Sub Dispose(disposing As Boolean)
         Try
+            If disposing Then _graphics.Dispose()
             If disposing AndAlso _components IsNot Nothing Then
                 ajl(_components)
             End If

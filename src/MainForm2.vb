@@ -132,9 +132,12 @@ Partial Public NotInheritable Class MainForm2
     End Sub
 
     ''' <summary>
-    ''' Each BindingContextChanged starts a new thread, so repeated events give concurrent runs.
+    ''' A BindingContextChanged that comes while a load still runs starts no second one.
     ''' </summary>
     Private Sub StartRefresh(sender As Object, e As EventArgs) Handles MyBase.BindingContextChanged
+        If _monitor IsNot Nothing AndAlso IsThreadAlive(_monitor) Then
+            Return
+        End If
         _monitor = New Threading.Thread(New Threading.ThreadStart(AddressOf LoadSettings))
         StartThread(_monitor)
     End Sub
@@ -172,13 +175,12 @@ Partial Public NotInheritable Class MainForm2
         Else
             ' With scale 1.5 and a base of 12, the form font becomes 12 / 1.2 = 10.
             SetFont(Me, New Font(StringTable.GetString(342392636), CSng(RefreshInterval / (_scaleFactor - 0.3))))
-            ' This reads the form font after it has already been scaled, so the divisor is applied
-            ' twice. With a form font of 10 at scale 1.5, the result is 11 / 1.2 ≈ 9.17.
-            SetFont(ReadFontName(Me), New Font(StringTable.GetString(342392636), CSng((GetFontSize(GetFont(Me)) + 1.0F) / (_scaleFactor - 0.3))))
-            SetFont(ReadLimitValue(Me), New Font(StringTable.GetString(342392636), CSng((GetFontSize(GetFont(Me)) + 1.0F) / (_scaleFactor - 0.3))))
-            SetFont(ReadThresholdValue(Me), New Font(StringTable.GetString(342392636), CSng((GetFontSize(GetFont(Me)) + 1.0F) / (_scaleFactor - 0.3))))
-            SetFont(ReadFilterValue(Me), New Font(StringTable.GetString(342392636), CSng((GetFontSize(GetFont(Me)) + 1.0F) / (_scaleFactor - 0.3))))
-            SetFont(ReadSortValue(Me), New Font(StringTable.GetString(342392636), CSng((GetFontSize(GetFont(Me)) + 1.0F) / (_scaleFactor - 0.3))))
+            ' The base size plus one point is scaled once, so a base of 12 gives 13 / 1.2 ≈ 10.83.
+            SetFont(ReadFontName(Me), New Font(StringTable.GetString(342392636), CSng((RefreshInterval + 1.0F) / (_scaleFactor - 0.3))))
+            SetFont(ReadLimitValue(Me), New Font(StringTable.GetString(342392636), CSng((RefreshInterval + 1.0F) / (_scaleFactor - 0.3))))
+            SetFont(ReadThresholdValue(Me), New Font(StringTable.GetString(342392636), CSng((RefreshInterval + 1.0F) / (_scaleFactor - 0.3))))
+            SetFont(ReadFilterValue(Me), New Font(StringTable.GetString(342392636), CSng((RefreshInterval + 1.0F) / (_scaleFactor - 0.3))))
+            SetFont(ReadSortValue(Me), New Font(StringTable.GetString(342392636), CSng((RefreshInterval + 1.0F) / (_scaleFactor - 0.3))))
         End If
     End Sub
 End Class

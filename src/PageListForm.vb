@@ -13,10 +13,10 @@ Public Class PageListForm
         set_fonts()
 
         ' The column widths add up to 90% of the form width.
-        PageList.Columns.Add("Author" & vbTab & "(version)", CInt(Me.Width * 0.1), HorizontalAlignment.Left)
-        PageList.Columns.Add("Version", CInt(Me.Width * 0.15), HorizontalAlignment.Left)
         PageList.Columns.Add("Generated Date", CInt(Me.Width * 0.2), HorizontalAlignment.Left)
         PageList.Columns.Add("Title", CInt(Me.Width * 0.15), HorizontalAlignment.Left)
+        PageList.Columns.Add("Version", CInt(Me.Width * 0.15), HorizontalAlignment.Left)
+        PageList.Columns.Add("Author" & vbTab & "(version)", CInt(Me.Width * 0.1), HorizontalAlignment.Left)
         PageList.Columns.Add("Pull-request", CInt(Me.Width * 0.15), HorizontalAlignment.Left)
         PageList.Columns.Add("Description", CInt(Me.Width * 0.15), HorizontalAlignment.Left)
 
