@@ -1,4 +1,0 @@
-Partial Public Class MainForm2
-    Inherits System.Windows.Forms.Form
-
-End Class
