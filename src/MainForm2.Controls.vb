@@ -61,11 +61,11 @@ Partial Public NotInheritable Class MainForm2
         Return form.TabPanel
     End Function
 
-    Private Shared Sub ArrangeSectionPanel(form As MainForm2, control As CustomPanel)
+    Private Shared Sub ArrangeSectionPanel(form As MainForm2, control As TabControl)
         form.Controller = control
     End Sub
 
-    Private Shared Function GetSourceNameA(form As MainForm2) As CustomPanel
+    Private Shared Function GetSourceNameA(form As MainForm2) As TabControl
         Return form.Controller
     End Function
 

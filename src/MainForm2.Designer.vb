@@ -17,7 +17,7 @@ Partial NotInheritable Class MainForm2
     Friend WithEvents CountLabel As System.Windows.Forms.Label
     Friend WithEvents TotalLabel As System.Windows.Forms.Label
     Friend WithEvents RefreshTimer As System.Windows.Forms.Timer
-    Friend WithEvents Controller As CustomPanel
+    Friend WithEvents Controller As System.Windows.Forms.TabControl
     Friend WithEvents GeneralTab As System.Windows.Forms.TabPage
     Friend WithEvents AdvancedTab As System.Windows.Forms.TabPage
     Friend WithEvents LogTab As System.Windows.Forms.TabPage

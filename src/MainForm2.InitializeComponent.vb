@@ -12,7 +12,7 @@ Partial Public NotInheritable Class MainForm2
         ArrangeLabelBottom(Me, New System.Windows.Forms.Label())
         ArrangeLabelCenter(Me, New System.Windows.Forms.Label())
         ArrangePanelRight(Me, New System.Windows.Forms.Panel())
-        ArrangeSectionPanel(Me, New CustomPanel())
+        ArrangeSectionPanel(Me, New System.Windows.Forms.TabControl())
         ArrangeTabPage(Me, New System.Windows.Forms.TabPage())
         ArrangePanelFill(Me, New System.Windows.Forms.Panel())
         ArrangeGroupBox(Me, New System.Windows.Forms.GroupBox())
