@@ -10,14 +10,14 @@ Partial Public NotInheritable Class MainForm2
         Dim columnWidths As String
         Dim itemWidths As String
 
-        If CompareStrings(FormatText(StringTable.wl(342392823), StringTable.wl(342392694)), StringTable.wl(342392724), False) = 0 Then
-            ResolveValue(StringTable.wl(342392823), StringTable.wl(342392679), CStr(jg(IntToText(GetFormLocation(Me).X), StringTable.wl(342392181), IntToText(GetFormLocation(Me).Y))))
-            ResolveValue(StringTable.wl(342392823), StringTable.wl(342392581), CStr(jg(IntToText(GetFormSize(Me).Width), StringTable.wl(342392181), IntToText(GetFormSize(Me).Height))))
+        If FormatText(StringTable.wl(342392823), StringTable.wl(342392694)) = StringTable.wl(342392724) Then
+            ResolveValue(StringTable.wl(342392823), StringTable.wl(342392679), (CStr(Me.Location.X) & StringTable.wl(342392181) & CStr(Me.Location.Y)))
+            ResolveValue(StringTable.wl(342392823), StringTable.wl(342392581), (CStr(Me.Size.Width) & StringTable.wl(342392181) & CStr(Me.Size.Height)))
         End If
 
         ' Position and size are saved before this check, so turning off only this setting still
         ' keeps them.
-        If CompareStrings(FormatText(StringTable.wl(342392823), StringTable.wl(342392705)), StringTable.wl(342392724), False) <> 0 Then
+        If FormatText(StringTable.wl(342392823), StringTable.wl(342392705)) <> StringTable.wl(342392724) Then
             Return
         End If
 
@@ -26,22 +26,22 @@ Partial Public NotInheritable Class MainForm2
 
         ' Always reads fourteen widths, whatever the first list's actual column count.
         For i As Integer = 0 To 13
-            columnWidths = CStr(jg(columnWidths, IntToText(GetColumnHeaderWidth(ajh(GetColumns(ReadToolTipText(Me)), i))), StringTable.wl(342392181)))
+            columnWidths = columnWidths & CStr(_holdingsList.Columns(i).Width) & StringTable.wl(342392181)
         Next
-        columnWidths = CStr(jf(columnWidths, 0, aiv(columnWidths) - 1))
+        columnWidths = Mid(columnWidths, 1, Len(columnWidths) - 1)
 
         ' Always reads seven widths for the second list.
         For j As Integer = 0 To 6
-            itemWidths = CStr(jg(itemWidths, IntToText(GetColumnHeaderWidth(ajh(GetColumns(ReadListItems(Me)), j))), StringTable.wl(342392181)))
+            itemWidths = itemWidths & CStr(_watchList.Columns(j).Width) & StringTable.wl(342392181)
         Next
-        itemWidths = CStr(jf(itemWidths, 0, aiv(itemWidths) - 1))
+        itemWidths = Mid(itemWidths, 1, Len(itemWidths) - 1)
 
         ResolveValue(StringTable.wl(342392823), StringTable.wl(342392375), columnWidths)
         ResolveValue(StringTable.wl(342392823), StringTable.wl(342392275), itemWidths)
     End Sub
 
     Private Sub OnFormLoad(sender As Object, e As System.EventArgs) Handles MyBase.FormClosed
-        ExitApplication(0)
+        Environment.Exit(0)
     End Sub
 
     <System.Diagnostics.DebuggerNonUserCode()>
@@ -49,11 +49,11 @@ Partial Public NotInheritable Class MainForm2
         Try
             If disposing Then _graphics.Dispose()
             If disposing AndAlso _components IsNot Nothing Then
-                ajl(_components)
+                _components.Dispose()
             End If
         Finally
             ' In Finally so base disposal runs even when disposing the components throws.
-            DisposeForm(Me, disposing)
+            MyBase.Dispose(disposing)
         End Try
     End Sub
 

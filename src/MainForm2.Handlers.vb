@@ -4,30 +4,30 @@ Imports System.Xml
 Partial Public NotInheritable Class MainForm2
     Inherits Form
 
-    Private Sub SaveSelectedEntries(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub SaveSelectedEntries(ByVal sender As Object, ByVal e As EventArgs) Handles _holdingsDeleteButton.Click
         ' An empty list returns before the confirmation prompt appears.
-        If GetCount(GetItems(ReadToolTipText(Me))) <= 0 Then
+        If _holdingsList.Items.Count <= 0 Then
             Return
         End If
-        FocusControl(ReadToolTipText(Me))
-        If ShowMsgBox(StringTable.Lookup(342390118), MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation, StringTable.Lookup(342390141)) <> MsgBoxResult.Yes Then
+        _holdingsList.Focus()
+        If MsgBox(StringTable.Lookup(342390118), MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation, StringTable.Lookup(342390141)) <> MsgBoxResult.Yes Then
             Return
         End If
         ' The first selected index is captured before any entry is removed.
         Try
-            Mode = GetIndexAt(GetSelectedIndices(ReadToolTipText(Me)), 0)
+            Mode = _holdingsList.SelectedIndices(0)
         Catch ex As Exception
         End Try
         Try
-            For Each item As ListViewItem In GetSelectedItems(ReadToolTipText(Me))
-                Dim root As Object = GetDocumentElement(SettingsDocument)
-                Dim name As String = DirectCast(GetItemText(item), String)
-                Dim path As String = DirectCast(ConcatText(StringTable.Lookup(342390440), name, StringTable.Lookup(342390354)), String)
-                Dim node As XmlNode = DirectCast(SelectNode(SettingsDocument, path), XmlNode)
-                RemoveChildNode(root, node)
+            For Each item As ListViewItem In _holdingsList.SelectedItems
+                Dim root As Object = SettingsDocument.DocumentElement
+                Dim name As String = item.Text
+                Dim path As String = StringTable.Lookup(342390440) & name & StringTable.Lookup(342390354)
+                Dim node As XmlNode = SettingsDocument.SelectSingleNode(path)
+                root.RemoveChild(node)
             Next
         Catch ex As Exception
-            ShowMsgBox(ConcatStrings(StringTable.Lookup(342390030), GetExceptionMessage(ex)), MsgBoxStyle.Exclamation, StringTable.Lookup(342391453))
+            MsgBox(StringTable.Lookup(342390030) & ex.Message, MsgBoxStyle.Exclamation, StringTable.Lookup(342391453))
         End Try
         ' The save below runs even when the removal loop above threw, so entries removed before
         ' the failure are still written out.
@@ -36,67 +36,67 @@ Partial Public NotInheritable Class MainForm2
         ' The path goes in through a by-reference argument of a late-bound call, and copyBack(0)
         ' reports whether the callee changed it. Only then is the new value copied back into
         ' Config.DocumentPath.
-        LateCallMember(SettingsDocument, Nothing, StringTable.Lookup(342390374), args, Nothing, Nothing, copyBack, True)
+        NewLateBinding.LateCall(SettingsDocument, Nothing, StringTable.Lookup(342390374), args, Nothing, Nothing, copyBack, True)
         If copyBack(0) Then
-            Config.DocumentPath = CopyObjectValue(args(0))
+            Config.DocumentPath = args(0)
         End If
-        ShowMsgBox(StringTable.Lookup(342390095), MsgBoxStyle.Information, StringTable.Lookup(342391453))
-        SetEnabled(ReadColumnValue(Me), True)
-        ClickButton(ReadColumnValue(Me))
+        MsgBox(StringTable.Lookup(342390095), MsgBoxStyle.Information, StringTable.Lookup(342391453))
+        _holdingsRefreshButton.Enabled = True
+        _holdingsRefreshButton.PerformClick()
     End Sub
 
-    Private Sub RefreshSelectionState(ByVal sender As Object, ByVal e As EventArgs)
-        FocusControl(ReadListItems(Me))
+    Private Sub RefreshSelectionState(ByVal sender As Object, ByVal e As EventArgs) Handles _watchEntryButton.Click
+        _watchList.Focus()
         ' Returning on an empty list keeps the focused-item reads below from running with no rows.
-        If GetCount(GetItems(ReadListItems(Me))) <= 0 Then
+        If _watchList.Items.Count <= 0 Then
             Return
         End If
         ' The title comes from column 1 and the label wraps column 0 between two strings. The edit
         ' and status handlers follow the same pattern.
-        SetFormTitle(GetEntryForm(GetForms()), GetSubItemText(GetSubItemAt(GetSubItems(GetFocusedItem(ReadListItems(Me))), 1)))
-        SetLabelContent(GetEntryLabel(GetEntryForm(GetForms())), ConcatText(StringTable.Lookup(342390329), GetSubItemText(GetSubItemAt(GetSubItems(GetFocusedItem(ReadListItems(Me))), 0)), StringTable.Lookup(342390241)))
-        ShowForm(GetEntryForm(GetForms()))
+        My.Forms.DigitEntryForm.Text = _watchList.FocusedItem.SubItems(1).Text
+        My.Forms.DigitEntryForm.ResultLabel.Text = StringTable.Lookup(342390329) & _watchList.FocusedItem.SubItems(0).Text & StringTable.Lookup(342390241)
+        My.Forms.DigitEntryForm.ShowDialog()
     End Sub
 
-    Private Sub ApplyEntryChanges(ByVal sender As Object, ByVal e As EventArgs)
-        FocusControl(ReadListItems(Me))
-        If GetCount(GetItems(ReadListItems(Me))) <= 0 Then
+    Private Sub ApplyEntryChanges(ByVal sender As Object, ByVal e As EventArgs) Handles _watchEditButton.Click
+        _watchList.Focus()
+        If _watchList.Items.Count <= 0 Then
             Return
         End If
-        SetFormTitle(GetEditForm(GetForms()), GetSubItemText(GetSubItemAt(GetSubItems(GetFocusedItem(ReadListItems(Me))), 1)))
-        SetLabelContent(GetEditLabel(GetEditForm(GetForms())), ConcatText(StringTable.Lookup(342390252), GetSubItemText(GetSubItemAt(GetSubItems(GetFocusedItem(ReadListItems(Me))), 0)), StringTable.Lookup(342390241)))
-        ShowForm(GetEditForm(GetForms()))
+        My.Forms.EditForm.Text = _watchList.FocusedItem.SubItems(1).Text
+        My.Forms.EditForm.EditLabel.Text = StringTable.Lookup(342390252) & _watchList.FocusedItem.SubItems(0).Text & StringTable.Lookup(342390241)
+        My.Forms.EditForm.ShowDialog()
     End Sub
 
-    Private Sub ToggleEntryStatus(ByVal sender As Object, ByVal e As EventArgs)
-        FocusControl(ReadListItems(Me))
-        If GetCount(GetItems(ReadListItems(Me))) <= 0 Then
+    Private Sub ToggleEntryStatus(ByVal sender As Object, ByVal e As EventArgs) Handles _watchStatusButton.Click
+        _watchList.Focus()
+        If _watchList.Items.Count <= 0 Then
             Return
         End If
-        SetFormTitle(GetStatusForm(GetForms()), GetSubItemText(GetSubItemAt(GetSubItems(GetFocusedItem(ReadListItems(Me))), 1)))
-        SetLabelContent(GetStatusLabel(GetStatusForm(GetForms())), ConcatText(StringTable.Lookup(342390167), GetSubItemText(GetSubItemAt(GetSubItems(GetFocusedItem(ReadListItems(Me))), 0)), StringTable.Lookup(342390241)))
-        ShowForm(GetStatusForm(GetForms()))
+        My.Forms.StatusForm.Text = _watchList.FocusedItem.SubItems(1).Text
+        My.Forms.StatusForm.StatusLabel.Text = StringTable.Lookup(342390167) & _watchList.FocusedItem.SubItems(0).Text & StringTable.Lookup(342390241)
+        My.Forms.StatusForm.ShowDialog()
     End Sub
 
-    Private Sub ReloadEntryList(ByVal sender As Object, ByVal e As EventArgs)
-        FocusControl(ReadListItems(Me))
-        ShowForm(GetDataSourceApi(GetForms()))
+    Private Sub ReloadEntryList(ByVal sender As Object, ByVal e As EventArgs) Handles _watchAddButton.Click
+        _watchList.Focus()
+        My.Forms.MainForm.ShowDialog()
     End Sub
 
-    Private Sub ProcessEntryUpdates(ByVal sender As Object, ByVal e As EventArgs)
-        FocusControl(ReadListItems(Me))
-        If GetCount(GetItems(ReadListItems(Me))) <= 0 Then
+    Private Sub ProcessEntryUpdates(ByVal sender As Object, ByVal e As EventArgs) Handles _watchNoteButton.Click
+        _watchList.Focus()
+        If _watchList.Items.Count <= 0 Then
             Return
         End If
-        SetFormTitle(GetDataSourceApd(GetForms()), ConcatStrings(StringTable.Lookup(342390082), GetSubItemText(GetSubItemAt(GetSubItems(GetFocusedItem(ReadListItems(Me))), 1))))
+        My.Forms.SettingsForm.Text = StringTable.Lookup(342390082) & _watchList.FocusedItem.SubItems(1).Text
         ' The value field is made read-only before it is filled with column 0; column 6 fills the
         ' data field.
-        SetEditable(GetRecordValue(GetDataSourceApd(GetForms())), False)
-        DirectCast(GetDataSourceApd(GetForms()), SettingsForm).Message = DirectCast(GetSubItemText(GetSubItemAt(GetSubItems(GetFocusedItem(ReadListItems(Me))), 0)), String)
-        SetValueText(GetRecordValue(GetDataSourceApd(GetForms())), GetSubItemText(GetSubItemAt(GetSubItems(GetFocusedItem(ReadListItems(Me))), 0)))
-        SetValueText(GetRecordData(GetDataSourceApd(GetForms())), GetSubItemText(GetSubItemAt(GetSubItems(GetFocusedItem(ReadListItems(Me))), 6)))
+        My.Forms.SettingsForm.NumericInput.ReadOnly = True
+        My.Forms.SettingsForm.Message = _watchList.FocusedItem.SubItems(0).Text
+        My.Forms.SettingsForm.NumericInput.Text = _watchList.FocusedItem.SubItems(0).Text
+        My.Forms.SettingsForm.ValueTextBox.Text = _watchList.FocusedItem.SubItems(6).Text
         Try
-            Mode = GetIndexAt(GetSelectedIndices(ReadListItems(Me)), 0)
+            Mode = _watchList.SelectedIndices(0)
         Catch ex As Exception
         End Try
         ' A failed lookup above leaves Mode unchanged. Index 0 is raised to 1, so rows 0 and 1
@@ -104,31 +104,31 @@ Partial Public NotInheritable Class MainForm2
         If Mode = 0 Then
             Mode = 1
         End If
-        ShowForm(GetDataSourceApd(GetForms()))
+        My.Forms.SettingsForm.ShowDialog()
     End Sub
 
-    Private Sub StopWorkerThreads(ByVal sender As Object, ByVal e As EventArgs)
-        FocusControl(ReadListItems(Me))
+    Private Sub StopWorkerThreads(ByVal sender As Object, ByVal e As EventArgs) Handles btnRefresh.Click
+        _watchList.Focus()
         ' These lines abort and restart both threads rather than only stopping them. _exportThread
         ' is rerun on LoadDocument.
-        If IsThreadAlive(_loadThread) Then
-            AbortThread(_loadThread)
+        If _loadThread.IsAlive Then
+            _loadThread.Abort()
         End If
         _loadThread = New Thread(AddressOf WireEvents)
-        StartThread(_loadThread)
-        If IsThreadAlive(_exportThread) Then
-            AbortThread(_exportThread)
+        _loadThread.Start()
+        If _exportThread.IsAlive Then
+            _exportThread.Abort()
         End If
         _exportThread = New Thread(AddressOf LoadDocument)
-        StartThread(_exportThread)
+        _exportThread.Start()
     End Sub
 
-    Private Sub ShowEntryDetails(ByVal sender As Object, ByVal e As EventArgs)
-        If GetFocusedItem(ReadListItems(Me)) Is Nothing Then
+    Private Sub ShowEntryDetails(ByVal sender As Object, ByVal e As EventArgs) Handles _watchDetailsButton.Click
+        If _watchList.FocusedItem Is Nothing Then
             Return
         End If
         ' Only the first six characters of column 0 go into the link.
-        OpenLink(ConcatText(StringTable.Lookup(342391253), SubstringOf(GetSubItemText(GetSubItemAt(GetSubItems(GetFocusedItem(ReadListItems(Me))), 0)), 0, 6), StringTable.Lookup(342391173)))
+        Process.Start(StringTable.Lookup(342391253) & Mid(_watchList.FocusedItem.SubItems(0).Text, 1, 6) & StringTable.Lookup(342391173))
     End Sub
 
     Private Function FormatText(ByVal section As String, ByVal key As String) As String
@@ -138,15 +138,15 @@ Partial Public NotInheritable Class MainForm2
         Dim path As String
         ' This capacity must match the buffer length built from it.
         size = 255
-        buffer = DirectCast(BuildSpaces(size), String)
-        path = DirectCast(ConcatStrings(GetStartupPath(), StringTable.Lookup(342390049)), String)
+        buffer = Space(size)
+        path = Application.StartupPath & StringTable.Lookup(342390049)
         Dim defaultValue As String = String.Empty
         ' The result is the number of characters copied into the 255-space buffer. The buffer is
         ' cut to that length, so "30" comes back as a two-character string. A missing key and an
         ' empty value both give an empty string.
         length = TextParser.ProfileString(section, key, defaultValue, buffer, size, path)
         If length <> 0 Then
-            buffer = DirectCast(SubstringOf(buffer, 0, length), String)
+            buffer = Mid(buffer, 1, length)
         Else
             buffer = String.Empty
         End If
@@ -155,40 +155,40 @@ Partial Public NotInheritable Class MainForm2
 
     Private Function ResolveValue(ByVal section As String, ByVal key As String, ByVal value As String) As String
         Dim path As String
-        path = DirectCast(ConcatStrings(GetStartupPath(), StringTable.Lookup(342390049)), String)
+        path = Application.StartupPath & StringTable.Lookup(342390049)
         ' A zero return means the write failed; the message then carries the last Win32 error
         ' code.
         If TextParser.ProfileString(section, key, value, path) = 0 Then
-            ShowMessage(ConcatStrings(StringTable.Lookup(342390071), IntToText(GetLastDllError(GetErrObject()))))
+            MsgBox(StringTable.Lookup(342390071) & CStr(Err.LastDllError))
         End If
         ' The result is always Nothing; callers learn of failure only through the message box
         ' shown above.
         Return Nothing
     End Function
 
-    Private Sub ExportEntriesToFile(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ExportEntriesToFile(ByVal sender As Object, ByVal e As EventArgs) Handles AlwaysOnTopCheck.Click
         Try
             ' The flag is written first, then applied to the window from the same check box.
-            ResolveValue(StringTable.Lookup(342392823), StringTable.Lookup(342392592), DirectCast(BoolToText(IsCheckBoxChecked(ReadStatusLabel(Me))), String))
-            SetTopMost(Me, IsCheckBoxChecked(ReadStatusLabel(Me)))
+            ResolveValue(StringTable.Lookup(342392823), StringTable.Lookup(342392592), CStr(AlwaysOnTopCheck.Checked))
+            Me.TopMost = AlwaysOnTopCheck.Checked
         Catch ex As Exception
-            ShowMsgBox(ConcatStrings(StringTable.Lookup(342389956), GetExceptionMessage(ex)), MsgBoxStyle.Critical, StringTable.Lookup(342391453))
+            MsgBox(StringTable.Lookup(342389956) & ex.Message, MsgBoxStyle.Critical, StringTable.Lookup(342391453))
         End Try
     End Sub
 
-    Private Sub SaveWindowSize(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub SaveWindowSize(ByVal sender As Object, ByVal e As EventArgs) Handles RememberPositionCheck.Click
         Try
-            ResolveValue(StringTable.Lookup(342392823), StringTable.Lookup(342392694), DirectCast(BoolToText(IsCheckBoxChecked(ReadHeaderText(Me))), String))
+            ResolveValue(StringTable.Lookup(342392823), StringTable.Lookup(342392694), CStr(RememberPositionCheck.Checked))
             ' Both values are stored as the two numbers joined by the separator; X=100, Y=50 gives
             ' 100, the separator, then 50.
-            ResolveValue(StringTable.Lookup(342392823), StringTable.Lookup(342392679), DirectCast(ConcatText(IntToText(GetFormLocation(Me).X), StringTable.Lookup(342392181), IntToText(GetFormLocation(Me).Y)), String))
-            ResolveValue(StringTable.Lookup(342392823), StringTable.Lookup(342392581), DirectCast(ConcatText(IntToText(GetFormSize(Me).Width), StringTable.Lookup(342392181), IntToText(GetFormSize(Me).Height)), String))
+            ResolveValue(StringTable.Lookup(342392823), StringTable.Lookup(342392679), (CStr(Me.Location.X) & StringTable.Lookup(342392181) & CStr(Me.Location.Y)))
+            ResolveValue(StringTable.Lookup(342392823), StringTable.Lookup(342392581), (CStr(Me.Size.Width) & StringTable.Lookup(342392181) & CStr(Me.Size.Height)))
         Catch ex As Exception
-            ShowMsgBox(ConcatStrings(StringTable.Lookup(342389956), GetExceptionMessage(ex)), MsgBoxStyle.Critical, StringTable.Lookup(342391453))
+            MsgBox(StringTable.Lookup(342389956) & ex.Message, MsgBoxStyle.Critical, StringTable.Lookup(342391453))
         End Try
     End Sub
 
-    Private Sub BuildReportText(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub BuildReportText(ByVal sender As Object, ByVal e As EventArgs) Handles RememberColumnsCheck.Click
         Dim i As Integer
         Dim j As Integer
         Try
@@ -197,118 +197,118 @@ Partial Public NotInheritable Class MainForm2
             ' The loops expect at least 14 columns here and 7 in the second list. A shorter list
             ' ends in the catch below, before anything is written.
             For i = 0 To 13
-                primaryWidths = DirectCast(ConcatText(primaryWidths, IntToText(GetColumnHeaderWidth(GetColumnAt(GetColumns(ReadToolTipText(Me)), i))), StringTable.Lookup(342392181)), String)
+                primaryWidths = primaryWidths & CStr(_holdingsList.Columns(i).Width) & StringTable.Lookup(342392181)
             Next
             ' This drops exactly one trailing character, so it strips the separator only when that
             ' separator is one character long.
-            primaryWidths = DirectCast(SubstringOf(primaryWidths, 0, GetLength(primaryWidths) - 1), String)
+            primaryWidths = Mid(primaryWidths, 1, Len(primaryWidths) - 1)
             For j = 0 To 6
-                secondaryWidths = DirectCast(ConcatText(secondaryWidths, IntToText(GetColumnHeaderWidth(GetColumnAt(GetColumns(ReadListItems(Me)), j))), StringTable.Lookup(342392181)), String)
+                secondaryWidths = secondaryWidths & CStr(_watchList.Columns(j).Width) & StringTable.Lookup(342392181)
             Next
-            secondaryWidths = DirectCast(SubstringOf(secondaryWidths, 0, GetLength(secondaryWidths) - 1), String)
-            ResolveValue(StringTable.Lookup(342392823), StringTable.Lookup(342392705), DirectCast(BoolToText(IsCheckBoxChecked(ReadSourcePath(Me))), String))
+            secondaryWidths = Mid(secondaryWidths, 1, Len(secondaryWidths) - 1)
+            ResolveValue(StringTable.Lookup(342392823), StringTable.Lookup(342392705), CStr(RememberColumnsCheck.Checked))
             ResolveValue(StringTable.Lookup(342392823), StringTable.Lookup(342392375), primaryWidths)
             ResolveValue(StringTable.Lookup(342392823), StringTable.Lookup(342392275), secondaryWidths)
             ' This runs only after all three keys are written.
             Me.LoadColumns()
         Catch ex As Exception
-            ShowMsgBox(ConcatStrings(StringTable.Lookup(342389956), GetExceptionMessage(ex)), MsgBoxStyle.Critical, StringTable.Lookup(342391453))
+            MsgBox(StringTable.Lookup(342389956) & ex.Message, MsgBoxStyle.Critical, StringTable.Lookup(342391453))
         End Try
     End Sub
 
-    Private Sub RunTimedRefresh(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub RunTimedRefresh(ByVal sender As Object, ByVal e As EventArgs) Handles RefreshIntervalCombo.SelectionChangeCommitted
         Try
-            ResolveValue(StringTable.Lookup(342392823), StringTable.Lookup(342392739), DirectCast(GetComboBoxText(ReadTargetPath(Me)), String))
-            If ParseDouble(GetComboBoxText(ReadTargetPath(Me))) <> 0 Then
-                SetTimerEnabled(ReadIntervalText(Me), True)
+            ResolveValue(StringTable.Lookup(342392823), StringTable.Lookup(342392739), RefreshIntervalCombo.Text)
+            If CDbl(RefreshIntervalCombo.Text) <> 0 Then
+                RefreshTimer.Enabled = True
                 ' The interval is read back from the INI key just written, not from the combo
                 ' text. Seconds become milliseconds, so 2.5 gives 2500. The key is written before
                 ' the text is parsed, so text that fails to parse is still stored.
-                SetTimerInterval(ReadIntervalText(Me), CInt(RoundValue(ParseDouble(FormatText(StringTable.Lookup(342392823), StringTable.Lookup(342392739))) * 1000)))
+                RefreshTimer.Interval = CInt(Math.Round(CDbl(FormatText(StringTable.Lookup(342392823), StringTable.Lookup(342392739))) * 1000))
             Else
-                SetTimerEnabled(ReadIntervalText(Me), False)
+                RefreshTimer.Enabled = False
             End If
         Catch ex As Exception
-            ShowMsgBox(ConcatStrings(StringTable.Lookup(342389956), GetExceptionMessage(ex)), MsgBoxStyle.Critical, StringTable.Lookup(342391453))
+            MsgBox(StringTable.Lookup(342389956) & ex.Message, MsgBoxStyle.Critical, StringTable.Lookup(342391453))
         End Try
     End Sub
 
-    Private Sub RunTimedCheck(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub RunTimedCheck(ByVal sender As Object, ByVal e As EventArgs) Handles IndexIntervalCombo.SelectionChangeCommitted
         Try
-            ResolveValue(StringTable.Lookup(342392823), StringTable.Lookup(342392649), DirectCast(GetComboBoxText(ReadFileName(Me)), String))
-            If ParseDouble(GetComboBoxText(ReadFileName(Me))) <> 0 Then
-                SetTimerEnabled(ReadTimerTag(Me), True)
-                SetTimerInterval(ReadTimerTag(Me), CInt(RoundValue(ParseDouble(FormatText(StringTable.Lookup(342392823), StringTable.Lookup(342392649))) * 1000)))
+            ResolveValue(StringTable.Lookup(342392823), StringTable.Lookup(342392649), IndexIntervalCombo.Text)
+            If CDbl(IndexIntervalCombo.Text) <> 0 Then
+                IndexTimer.Enabled = True
+                IndexTimer.Interval = CInt(Math.Round(CDbl(FormatText(StringTable.Lookup(342392823), StringTable.Lookup(342392649))) * 1000))
             Else
-                SetTimerEnabled(ReadTimerTag(Me), False)
+                IndexTimer.Enabled = False
             End If
         Catch ex As Exception
-            ShowMsgBox(ConcatStrings(StringTable.Lookup(342389956), GetExceptionMessage(ex)), MsgBoxStyle.Critical, StringTable.Lookup(342391453))
+            MsgBox(StringTable.Lookup(342389956) & ex.Message, MsgBoxStyle.Critical, StringTable.Lookup(342391453))
         End Try
     End Sub
 
-    Private Sub ManageWorkerThreads(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ManageWorkerThreads(ByVal sender As Object, ByVal e As EventArgs) Handles FontSizeCombo.SelectionChangeCommitted
         Try
-            ResolveValue(StringTable.Lookup(342392823), StringTable.Lookup(342392766), DirectCast(GetComboBoxText(ReadFooterText(Me)), String))
+            ResolveValue(StringTable.Lookup(342392823), StringTable.Lookup(342392766), FontSizeCombo.Text)
             ' RefreshInterval is set before the worker threads are restarted below.
-            RefreshInterval = ParseInteger(GetComboBoxText(ReadFooterText(Me)))
+            RefreshInterval = CInt(FontSizeCombo.Text)
             Me.UpdateFonts()
             ' Any live loader and monitor are aborted before replacements start, so each field
             ' holds only the newest thread.
-            If IsThreadAlive(_loadThread) Then
-                AbortThread(_loadThread)
+            If _loadThread.IsAlive Then
+                _loadThread.Abort()
             End If
             _loadThread = New Thread(AddressOf WireEvents)
-            StartThread(_loadThread)
-            If IsThreadAlive(_monitor) Then
-                AbortThread(_monitor)
+            _loadThread.Start()
+            If _monitor.IsAlive Then
+                _monitor.Abort()
             End If
             _monitor = New Thread(AddressOf LoadSettings)
-            StartThread(_monitor)
+            _monitor.Start()
         Catch ex As Exception
-            ShowMsgBox(ConcatStrings(StringTable.Lookup(342389956), GetExceptionMessage(ex)), MsgBoxStyle.Critical, StringTable.Lookup(342391453))
+            MsgBox(StringTable.Lookup(342389956) & ex.Message, MsgBoxStyle.Critical, StringTable.Lookup(342391453))
         End Try
     End Sub
 
-    Private Sub RunStartupSequence(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub RunStartupSequence(ByVal sender As Object, ByVal e As EventArgs) Handles ResetButton.Click
         Try
             ResolveValue(StringTable.Lookup(342392823), StringTable.Lookup(342392592), StringTable.Lookup(342392624))
             ' The key is written first; the window and both check boxes are then cleared to match
             ' the reset.
-            SetTopMost(Me, False)
-            SetChecked(ReadStatusLabel(Me), False)
-            SetChecked(ReadHeaderText(Me), False)
-            ResolveValue(StringTable.Lookup(342392823), StringTable.Lookup(342392694), DirectCast(BoolToText(IsCheckBoxChecked(ReadHeaderText(Me))), String))
-            SetChecked(ReadSourcePath(Me), False)
-            ResolveValue(StringTable.Lookup(342392823), StringTable.Lookup(342392705), DirectCast(BoolToText(IsCheckBoxChecked(ReadSourcePath(Me))), String))
+            Me.TopMost = False
+            AlwaysOnTopCheck.Checked = False
+            RememberPositionCheck.Checked = False
+            ResolveValue(StringTable.Lookup(342392823), StringTable.Lookup(342392694), CStr(RememberPositionCheck.Checked))
+            RememberColumnsCheck.Checked = False
+            ResolveValue(StringTable.Lookup(342392823), StringTable.Lookup(342392705), CStr(RememberColumnsCheck.Checked))
             Me.LoadColumns()
             ' The INI keys get values from the string table, while the controls are set to 30, 60
             ' and 10. The timers therefore get 30000 ms and 60000 ms, taken from the combo text.
             ResolveValue(StringTable.Lookup(342392823), StringTable.Lookup(342392739), StringTable.Lookup(342389997))
-            SetComboText(ReadTargetPath(Me), IntToText(30))
-            SetTimerEnabled(ReadIntervalText(Me), True)
-            SetTimerInterval(ReadIntervalText(Me), CInt(RoundValue(ParseDouble(GetComboBoxText(ReadTargetPath(Me))) * 1000)))
+            RefreshIntervalCombo.Text = CStr(30)
+            RefreshTimer.Enabled = True
+            RefreshTimer.Interval = CInt(Math.Round(CDbl(RefreshIntervalCombo.Text) * 1000))
             ResolveValue(StringTable.Lookup(342392823), StringTable.Lookup(342392649), StringTable.Lookup(342389983))
-            SetComboText(ReadFileName(Me), IntToText(60))
-            SetTimerEnabled(ReadTimerTag(Me), True)
-            SetTimerInterval(ReadTimerTag(Me), CInt(RoundValue(ParseDouble(GetComboBoxText(ReadFileName(Me))) * 1000)))
+            IndexIntervalCombo.Text = CStr(60)
+            IndexTimer.Enabled = True
+            IndexTimer.Interval = CInt(Math.Round(CDbl(IndexIntervalCombo.Text) * 1000))
             ResolveValue(StringTable.Lookup(342392823), StringTable.Lookup(342392766), StringTable.Lookup(342389988))
-            SetComboText(ReadFooterText(Me), IntToText(10))
+            FontSizeCombo.Text = CStr(10)
             RefreshInterval = 10
             Me.UpdateFonts()
-            If IsThreadAlive(_loadThread) Then
-                AbortThread(_loadThread)
+            If _loadThread.IsAlive Then
+                _loadThread.Abort()
             End If
             _loadThread = New Thread(AddressOf WireEvents)
-            StartThread(_loadThread)
-            If IsThreadAlive(_monitor) Then
-                AbortThread(_monitor)
+            _loadThread.Start()
+            If _monitor.IsAlive Then
+                _monitor.Abort()
             End If
             _monitor = New Thread(AddressOf LoadSettings)
-            StartThread(_monitor)
-            ShowMsgBox(StringTable.Lookup(342390010), MsgBoxStyle.Information, StringTable.Lookup(342391453))
+            _monitor.Start()
+            MsgBox(StringTable.Lookup(342390010), MsgBoxStyle.Information, StringTable.Lookup(342391453))
         Catch ex As Exception
-            ShowMsgBox(ConcatStrings(StringTable.Lookup(342389905), GetExceptionMessage(ex)), MsgBoxStyle.Critical, StringTable.Lookup(342391453))
+            MsgBox(StringTable.Lookup(342389905) & ex.Message, MsgBoxStyle.Critical, StringTable.Lookup(342391453))
         End Try
     End Sub
 End Class

@@ -10,168 +10,168 @@ Partial Public NotInheritable Class MainForm2
       ' Each row places its controls from the right edge, stepping left by this width plus 5
       ' pixels. The n-th control gets Left = width - n*dr - (40 + 5n). With a width of 800 and dr
       ' of 100, that gives 655, 550, 445 and so on, down to 25 for the seventh.
-      Dim dr As Integer = GetContentWidth(ReadColumnValue(Me))
+      Dim dr As Integer = _holdingsRefreshButton.Width
 
-      SetLeftPosition(ReadColumnValue(Me), GetWidth(Me) - dr - 45)
+      _holdingsRefreshButton.Left = Me.Width - dr - 45
 
-      SetLeftPosition(ReadPrimaryLabel(Me), GetWidth(Me) - (dr * 2) - 50)
+      _holdingsEditButton.Left = Me.Width - (dr * 2) - 50
 
-      SetLeftPosition(ReadSecondaryLabel(Me), GetWidth(Me) - (dr * 3) - 55)
+      _holdingsStatusButton.Left = Me.Width - (dr * 3) - 55
 
-      SetLeftPosition(ReadHeaderRow(Me), GetWidth(Me) - (dr * 4) - 60)
+      _holdingsDeleteButton.Left = Me.Width - (dr * 4) - 60
 
-      SetLeftPosition(ReadDetailRow(Me), GetWidth(Me) - (dr * 5) - 65)
+      HoldingsDetailsButton.Left = Me.Width - (dr * 5) - 65
 
-      SetLeftPosition(ReadSummaryRow(Me), GetWidth(Me) - (dr * 6) - 70)
+      HoldingsNoteButton.Left = Me.Width - (dr * 6) - 70
 
-      SetLeftPosition(ReadFooterRow(Me), GetWidth(Me) - (dr * 7) - 75)
+      _holdingsAddButton.Left = Me.Width - (dr * 7) - 75
 
       ' The second row reuses the same seven offsets, so its controls line up with the first row
       ' column by column.
-      SetLeftPosition(ReadMarginValue(Me), GetWidth(Me) - dr - 45)
+      btnRefresh.Left = Me.Width - dr - 45
 
-      SetLeftPosition(ReadPaddingValue(Me), GetWidth(Me) - (dr * 2) - 50)
+      _watchEditButton.Left = Me.Width - (dr * 2) - 50
 
-      SetLeftPosition(ReadBorderValue(Me), GetWidth(Me) - (dr * 3) - 55)
+      _watchStatusButton.Left = Me.Width - (dr * 3) - 55
 
-      SetLeftPosition(ReadShadowValue(Me), GetWidth(Me) - (dr * 4) - 60)
+      _watchEntryButton.Left = Me.Width - (dr * 4) - 60
 
-      SetLeftPosition(ReadAnchorValue(Me), GetWidth(Me) - (dr * 5) - 65)
+      _watchDetailsButton.Left = Me.Width - (dr * 5) - 65
 
-      SetLeftPosition(ReadDockValue(Me), GetWidth(Me) - (dr * 6) - 70)
+      _watchNoteButton.Left = Me.Width - (dr * 6) - 70
 
-      SetLeftPosition(ReadTabValue(Me), GetWidth(Me) - (dr * 7) - 75)
+      _watchAddButton.Left = Me.Width - (dr * 7) - 75
 
       ' Columns are rebuilt from default shares only when this comparison is non-zero. Otherwise
       ' the columns already present, including saved widths applied by LoadColumns, are left
       ' unchanged on resize.
-      If CompareStrings(FormatText(StringTable.wl(342392823), StringTable.wl(342392705)), StringTable.wl(342392724), False) <> 0 Then
+      If FormatText(StringTable.wl(342392823), StringTable.wl(342392705)) <> StringTable.wl(342392724) Then
 
-         ClearColumns(GetColumns(ReadToolTipText(Me)))
+         _holdingsList.Columns.Clear()
 
-         SetListViewMode(ReadToolTipText(Me), View.Details)
+         _holdingsList.View = View.Details
 
-         SetShowItemToolTips(ReadToolTipText(Me), True)
+         _holdingsList.ShowItemToolTips = True
 
-         ClearColumns(GetColumns(ReadListItems(Me)))
+         _watchList.Columns.Clear()
 
-         SetListViewMode(ReadListItems(Me), View.Details)
+         _watchList.View = View.Details
 
-         SetShowItemToolTips(ReadListItems(Me), True)
+         _watchList.ShowItemToolTips = True
 
          ' The first list divides the width less 55 pixels. Its fourteen shares add up to 0.979,
          ' so at a width of 1055 the columns total about 979 pixels, and the first one is 52.
-         AddColumn(GetColumns(ReadToolTipText(Me)), StringTable.wl(342392431), CInt(RoundValue((GetWidth(Me) - 55) * 0.052)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.wl(342392431), CInt(Math.Round((Me.Width - 55) * 0.052)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadToolTipText(Me)), StringTable.wl(342392484), CInt(RoundValue((GetWidth(Me) - 55) * 0.116)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.wl(342392484), CInt(Math.Round((Me.Width - 55) * 0.116)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadToolTipText(Me)), StringTable.wl(342392446), CInt(RoundValue((GetWidth(Me) - 55) * 0.052)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.wl(342392446), CInt(Math.Round((Me.Width - 55) * 0.052)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadToolTipText(Me)), StringTable.wl(342392527), CInt(RoundValue((GetWidth(Me) - 55) * 0.052)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.wl(342392527), CInt(Math.Round((Me.Width - 55) * 0.052)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadToolTipText(Me)), StringTable.wl(342392329), CInt(RoundValue((GetWidth(Me) - 55) * 0.062)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.wl(342392329), CInt(Math.Round((Me.Width - 55) * 0.062)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadToolTipText(Me)), StringTable.wl(342392450), CInt(RoundValue((GetWidth(Me) - 55) * 0.062)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.wl(342392450), CInt(Math.Round((Me.Width - 55) * 0.062)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadToolTipText(Me)), StringTable.wl(342392471), CInt(RoundValue((GetWidth(Me) - 55) * 0.062)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.wl(342392471), CInt(Math.Round((Me.Width - 55) * 0.062)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadToolTipText(Me)), StringTable.wl(342392553), CInt(RoundValue((GetWidth(Me) - 55) * 0.062)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.wl(342392553), CInt(Math.Round((Me.Width - 55) * 0.062)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadToolTipText(Me)), StringTable.wl(342392503), CInt(RoundValue((GetWidth(Me) - 55) * 0.138)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.wl(342392503), CInt(Math.Round((Me.Width - 55) * 0.138)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadToolTipText(Me)), StringTable.wl(342392542), CInt(RoundValue((GetWidth(Me) - 55) * 0.052)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.wl(342392542), CInt(Math.Round((Me.Width - 55) * 0.052)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadToolTipText(Me)), StringTable.wl(342392401), CInt(RoundValue((GetWidth(Me) - 55) * 0.052)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.wl(342392401), CInt(Math.Round((Me.Width - 55) * 0.052)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadToolTipText(Me)), StringTable.wl(342392390), CInt(RoundValue((GetWidth(Me) - 55) * 0.088)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.wl(342392390), CInt(Math.Round((Me.Width - 55) * 0.088)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadToolTipText(Me)), StringTable.wl(342392354), CInt(RoundValue((GetWidth(Me) - 55) * 0.083)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.wl(342392354), CInt(Math.Round((Me.Width - 55) * 0.083)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadToolTipText(Me)), StringTable.wl(342392416), CInt(RoundValue((GetWidth(Me) - 55) * 0.046)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.wl(342392416), CInt(Math.Round((Me.Width - 55) * 0.046)), HorizontalAlignment.Left)
 
          ' The second list divides the full width. Its seven shares add up to 0.858, for example
          ' 58, 150, 200, 100, 100, 100 and 150 pixels at a width of 1000. Several titles repeat
          ' those of the first list in a different order.
-         AddColumn(GetColumns(ReadListItems(Me)), StringTable.wl(342392431), CInt(RoundValue(GetWidth(Me) * 0.058)), HorizontalAlignment.Left)
+         _watchList.Columns.Add(StringTable.wl(342392431), CInt(Math.Round(Me.Width * 0.058)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadListItems(Me)), StringTable.wl(342392484), CInt(RoundValue(GetWidth(Me) * 0.15)), HorizontalAlignment.Left)
+         _watchList.Columns.Add(StringTable.wl(342392484), CInt(Math.Round(Me.Width * 0.15)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadListItems(Me)), StringTable.wl(342392503), CInt(RoundValue(GetWidth(Me) * 0.2)), HorizontalAlignment.Left)
+         _watchList.Columns.Add(StringTable.wl(342392503), CInt(Math.Round(Me.Width * 0.2)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadListItems(Me)), StringTable.wl(342392542), CInt(RoundValue(GetWidth(Me) * 0.1)), HorizontalAlignment.Left)
+         _watchList.Columns.Add(StringTable.wl(342392542), CInt(Math.Round(Me.Width * 0.1)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadListItems(Me)), StringTable.wl(342392401), CInt(RoundValue(GetWidth(Me) * 0.1)), HorizontalAlignment.Left)
+         _watchList.Columns.Add(StringTable.wl(342392401), CInt(Math.Round(Me.Width * 0.1)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadListItems(Me)), StringTable.wl(342392390), CInt(RoundValue(GetWidth(Me) * 0.1)), HorizontalAlignment.Left)
+         _watchList.Columns.Add(StringTable.wl(342392390), CInt(Math.Round(Me.Width * 0.1)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadListItems(Me)), StringTable.wl(342392416), CInt(RoundValue(GetWidth(Me) * 0.15)), HorizontalAlignment.Left)
+         _watchList.Columns.Add(StringTable.wl(342392416), CInt(Math.Round(Me.Width * 0.15)), HorizontalAlignment.Left)
 
       End If
 
-      _clientWidth = GetWidth(Me)
+      _clientWidth = Me.Width
 
       ' This is the height change since the previous pass. For example, growing from 600 to 650
       ' gives 50, so the lists below become 50 taller and the controls beneath them move 50 down.
       ' _itemProvider is expected to hold the height saved at the end of the previous pass.
-      Dim heightDelta As Object = SubtractValues(GetHeight(Me), _itemProvider)
+      Dim heightDelta As Object = Me.Height - _itemProvider
 
-      SetHeight(ReadListHeaderText(Me), ConvertToInteger(AddValues(GetContentHeight(ReadListHeaderText(Me)), SubtractValues(GetHeight(Me), _itemProvider))))
+      TabPanel.Height = CInt(TabPanel.Height + (Me.Height - _itemProvider))
 
-      SetHeight(ReadSelectedIndex(Me), ConvertToInteger(AddValues(GetContentHeight(ReadSelectedIndex(Me)), heightDelta)))
+      _holdingsPanel.Height = CInt(_holdingsPanel.Height + heightDelta)
 
-      SetHeight(ReadSelectedText(Me), ConvertToInteger(AddValues(GetContentHeight(ReadSelectedText(Me)), heightDelta)))
+      _holdingsGroup.Height = CInt(_holdingsGroup.Height + heightDelta)
 
-      SetHeight(ReadToolTipText(Me), ConvertToInteger(AddValues(GetContentHeight(ReadToolTipText(Me)), heightDelta)))
+      _holdingsList.Height = CInt(_holdingsList.Height + heightDelta)
 
       ' SetLocation keeps the current X, so the Left values set at the top of this method survive
       ' for the row controls. Only Y moves, by heightDelta.
-      SetLocation(ReadFontName(Me), New Point(GetLocation(ReadFontName(Me)).X, ConvertToInteger(AddValues(GetLocation(ReadFontName(Me)).Y, heightDelta))))
+      TotalHoldingLabel.Location = New Point(TotalHoldingLabel.Location.X, CInt(TotalHoldingLabel.Location.Y + heightDelta))
 
-      SetLocation(ReadLimitValue(Me), New Point(GetLocation(ReadLimitValue(Me)).X, ConvertToInteger(AddValues(GetLocation(ReadLimitValue(Me)).Y, heightDelta))))
+      _totalDifferenceLabel.Location = New Point(_totalDifferenceLabel.Location.X, CInt(_totalDifferenceLabel.Location.Y + heightDelta))
 
-      SetLocation(ReadThresholdValue(Me), New Point(GetLocation(ReadThresholdValue(Me)).X, ConvertToInteger(AddValues(GetLocation(ReadThresholdValue(Me)).Y, heightDelta))))
+      TotalMarketValueLabel.Location = New Point(TotalMarketValueLabel.Location.X, CInt(TotalMarketValueLabel.Location.Y + heightDelta))
 
-      SetLocation(ReadFilterValue(Me), New Point(GetLocation(ReadFilterValue(Me)).X, ConvertToInteger(AddValues(GetLocation(ReadFilterValue(Me)).Y, heightDelta))))
+      TotalChangeLabel.Location = New Point(TotalChangeLabel.Location.X, CInt(TotalChangeLabel.Location.Y + heightDelta))
 
-      SetLocation(ReadSortValue(Me), New Point(GetLocation(ReadSortValue(Me)).X, ConvertToInteger(AddValues(GetLocation(ReadSortValue(Me)).Y, heightDelta))))
+      TotalProfitLabel.Location = New Point(TotalProfitLabel.Location.X, CInt(TotalProfitLabel.Location.Y + heightDelta))
 
-      SetLocation(ReadFooterRow(Me), New Point(GetLocation(ReadFooterRow(Me)).X, ConvertToInteger(AddValues(GetLocation(ReadFooterRow(Me)).Y, heightDelta))))
+      _holdingsAddButton.Location = New Point(_holdingsAddButton.Location.X, CInt(_holdingsAddButton.Location.Y + heightDelta))
 
-      SetLocation(ReadSummaryRow(Me), New Point(GetLocation(ReadSummaryRow(Me)).X, ConvertToInteger(AddValues(GetLocation(ReadSummaryRow(Me)).Y, heightDelta))))
+      HoldingsNoteButton.Location = New Point(HoldingsNoteButton.Location.X, CInt(HoldingsNoteButton.Location.Y + heightDelta))
 
-      SetLocation(ReadDetailRow(Me), New Point(GetLocation(ReadDetailRow(Me)).X, ConvertToInteger(AddValues(GetLocation(ReadDetailRow(Me)).Y, heightDelta))))
+      HoldingsDetailsButton.Location = New Point(HoldingsDetailsButton.Location.X, CInt(HoldingsDetailsButton.Location.Y + heightDelta))
 
-      SetLocation(ReadHeaderRow(Me), New Point(GetLocation(ReadHeaderRow(Me)).X, ConvertToInteger(AddValues(GetLocation(ReadHeaderRow(Me)).Y, heightDelta))))
+      _holdingsDeleteButton.Location = New Point(_holdingsDeleteButton.Location.X, CInt(_holdingsDeleteButton.Location.Y + heightDelta))
 
-      SetLocation(ReadSecondaryLabel(Me), New Point(GetLocation(ReadSecondaryLabel(Me)).X, ConvertToInteger(AddValues(GetLocation(ReadSecondaryLabel(Me)).Y, heightDelta))))
+      _holdingsStatusButton.Location = New Point(_holdingsStatusButton.Location.X, CInt(_holdingsStatusButton.Location.Y + heightDelta))
 
-      SetLocation(ReadPrimaryLabel(Me), New Point(GetLocation(ReadPrimaryLabel(Me)).X, ConvertToInteger(AddValues(GetLocation(ReadPrimaryLabel(Me)).Y, heightDelta))))
+      _holdingsEditButton.Location = New Point(_holdingsEditButton.Location.X, CInt(_holdingsEditButton.Location.Y + heightDelta))
 
-      SetLocation(ReadColumnValue(Me), New Point(GetLocation(ReadColumnValue(Me)).X, ConvertToInteger(AddValues(GetLocation(ReadColumnValue(Me)).Y, heightDelta))))
+      _holdingsRefreshButton.Location = New Point(_holdingsRefreshButton.Location.X, CInt(_holdingsRefreshButton.Location.Y + heightDelta))
 
-      SetHeight(ReadCaptionText(Me), ConvertToInteger(AddValues(GetContentHeight(ReadCaptionText(Me)), heightDelta)))
+      _watchListPanel.Height = CInt(_watchListPanel.Height + heightDelta)
 
-      SetHeight(ReadTooltipValue(Me), ConvertToInteger(AddValues(GetContentHeight(ReadTooltipValue(Me)), heightDelta)))
+      _watchListGroup.Height = CInt(_watchListGroup.Height + heightDelta)
 
-      SetHeight(ReadListItems(Me), ConvertToInteger(AddValues(GetContentHeight(ReadListItems(Me)), heightDelta)))
+      _watchList.Height = CInt(_watchList.Height + heightDelta)
 
-      SetLocation(ReadTabValue(Me), New Point(GetLocation(ReadTabValue(Me)).X, ConvertToInteger(AddValues(GetLocation(ReadTabValue(Me)).Y, heightDelta))))
+      _watchAddButton.Location = New Point(_watchAddButton.Location.X, CInt(_watchAddButton.Location.Y + heightDelta))
 
-      SetLocation(ReadDockValue(Me), New Point(GetLocation(ReadDockValue(Me)).X, ConvertToInteger(AddValues(GetLocation(ReadDockValue(Me)).Y, heightDelta))))
+      _watchNoteButton.Location = New Point(_watchNoteButton.Location.X, CInt(_watchNoteButton.Location.Y + heightDelta))
 
-      SetLocation(ReadAnchorValue(Me), New Point(GetLocation(ReadAnchorValue(Me)).X, ConvertToInteger(AddValues(GetLocation(ReadAnchorValue(Me)).Y, heightDelta))))
+      _watchDetailsButton.Location = New Point(_watchDetailsButton.Location.X, CInt(_watchDetailsButton.Location.Y + heightDelta))
 
-      SetLocation(ReadShadowValue(Me), New Point(GetLocation(ReadShadowValue(Me)).X, ConvertToInteger(AddValues(GetLocation(ReadShadowValue(Me)).Y, heightDelta))))
+      _watchEntryButton.Location = New Point(_watchEntryButton.Location.X, CInt(_watchEntryButton.Location.Y + heightDelta))
 
-      SetLocation(ReadBorderValue(Me), New Point(GetLocation(ReadBorderValue(Me)).X, ConvertToInteger(AddValues(GetLocation(ReadBorderValue(Me)).Y, heightDelta))))
+      _watchStatusButton.Location = New Point(_watchStatusButton.Location.X, CInt(_watchStatusButton.Location.Y + heightDelta))
 
-      SetLocation(ReadPaddingValue(Me), New Point(GetLocation(ReadPaddingValue(Me)).X, ConvertToInteger(AddValues(GetLocation(ReadPaddingValue(Me)).Y, heightDelta))))
+      _watchEditButton.Location = New Point(_watchEditButton.Location.X, CInt(_watchEditButton.Location.Y + heightDelta))
 
-      SetLocation(ReadMarginValue(Me), New Point(GetLocation(ReadMarginValue(Me)).X, ConvertToInteger(AddValues(GetLocation(ReadMarginValue(Me)).Y, heightDelta))))
+      btnRefresh.Location = New Point(btnRefresh.Location.X, CInt(btnRefresh.Location.Y + heightDelta))
 
       ' This must stay the last step. The next call measures its height change against this value,
       ' so moving it above the delta would make every shift zero.
-      _itemProvider = GetHeight(Me)
+      _itemProvider = Me.Height
 
    End Sub
 
@@ -186,111 +186,111 @@ Partial Public NotInheritable Class MainForm2
    ''' </summary>
    Private Sub LoadColumns()
 
-      ClearColumns(GetColumns(ReadToolTipText(Me)))
+      _holdingsList.Columns.Clear()
 
-      SetListViewMode(ReadToolTipText(Me), View.Details)
+      _holdingsList.View = View.Details
 
-      SetShowItemToolTips(ReadToolTipText(Me), True)
+      _holdingsList.ShowItemToolTips = True
 
-      ClearColumns(GetColumns(ReadListItems(Me)))
+      _watchList.Columns.Clear()
 
-      SetListViewMode(ReadListItems(Me), View.Details)
+      _watchList.View = View.Details
 
-      SetShowItemToolTips(ReadListItems(Me), True)
+      _watchList.ShowItemToolTips = True
 
-      If CompareStrings(FormatText(StringTable.wl(342392823), StringTable.wl(342392705)), StringTable.wl(342392724), False) <> 0 Then
+      If FormatText(StringTable.wl(342392823), StringTable.wl(342392705)) <> StringTable.wl(342392724) Then
 
-         AddColumn(GetColumns(ReadToolTipText(Me)), StringTable.wl(342392431), CInt(RoundValue((GetWidth(Me) - 55) * 0.052)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.wl(342392431), CInt(Math.Round((Me.Width - 55) * 0.052)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadToolTipText(Me)), StringTable.wl(342392484), CInt(RoundValue((GetWidth(Me) - 55) * 0.116)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.wl(342392484), CInt(Math.Round((Me.Width - 55) * 0.116)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadToolTipText(Me)), StringTable.wl(342392446), CInt(RoundValue((GetWidth(Me) - 55) * 0.052)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.wl(342392446), CInt(Math.Round((Me.Width - 55) * 0.052)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadToolTipText(Me)), StringTable.wl(342392527), CInt(RoundValue((GetWidth(Me) - 55) * 0.052)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.wl(342392527), CInt(Math.Round((Me.Width - 55) * 0.052)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadToolTipText(Me)), StringTable.wl(342392329), CInt(RoundValue((GetWidth(Me) - 55) * 0.062)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.wl(342392329), CInt(Math.Round((Me.Width - 55) * 0.062)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadToolTipText(Me)), StringTable.wl(342392450), CInt(RoundValue((GetWidth(Me) - 55) * 0.062)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.wl(342392450), CInt(Math.Round((Me.Width - 55) * 0.062)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadToolTipText(Me)), StringTable.wl(342392471), CInt(RoundValue((GetWidth(Me) - 55) * 0.062)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.wl(342392471), CInt(Math.Round((Me.Width - 55) * 0.062)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadToolTipText(Me)), StringTable.wl(342392553), CInt(RoundValue((GetWidth(Me) - 55) * 0.062)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.wl(342392553), CInt(Math.Round((Me.Width - 55) * 0.062)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadToolTipText(Me)), StringTable.wl(342392503), CInt(RoundValue((GetWidth(Me) - 55) * 0.138)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.wl(342392503), CInt(Math.Round((Me.Width - 55) * 0.138)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadToolTipText(Me)), StringTable.wl(342392542), CInt(RoundValue((GetWidth(Me) - 55) * 0.052)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.wl(342392542), CInt(Math.Round((Me.Width - 55) * 0.052)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadToolTipText(Me)), StringTable.wl(342392401), CInt(RoundValue((GetWidth(Me) - 55) * 0.052)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.wl(342392401), CInt(Math.Round((Me.Width - 55) * 0.052)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadToolTipText(Me)), StringTable.wl(342392390), CInt(RoundValue((GetWidth(Me) - 55) * 0.088)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.wl(342392390), CInt(Math.Round((Me.Width - 55) * 0.088)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadToolTipText(Me)), StringTable.wl(342392354), CInt(RoundValue((GetWidth(Me) - 55) * 0.083)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.wl(342392354), CInt(Math.Round((Me.Width - 55) * 0.083)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadToolTipText(Me)), StringTable.wl(342392416), CInt(RoundValue((GetWidth(Me) - 55) * 0.046)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.wl(342392416), CInt(Math.Round((Me.Width - 55) * 0.046)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadListItems(Me)), StringTable.wl(342392431), CInt(RoundValue(GetWidth(Me) * 0.058)), HorizontalAlignment.Left)
+         _watchList.Columns.Add(StringTable.wl(342392431), CInt(Math.Round(Me.Width * 0.058)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadListItems(Me)), StringTable.wl(342392484), CInt(RoundValue(GetWidth(Me) * 0.15)), HorizontalAlignment.Left)
+         _watchList.Columns.Add(StringTable.wl(342392484), CInt(Math.Round(Me.Width * 0.15)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadListItems(Me)), StringTable.wl(342392503), CInt(RoundValue(GetWidth(Me) * 0.2)), HorizontalAlignment.Left)
+         _watchList.Columns.Add(StringTable.wl(342392503), CInt(Math.Round(Me.Width * 0.2)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadListItems(Me)), StringTable.wl(342392542), CInt(RoundValue(GetWidth(Me) * 0.1)), HorizontalAlignment.Left)
+         _watchList.Columns.Add(StringTable.wl(342392542), CInt(Math.Round(Me.Width * 0.1)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadListItems(Me)), StringTable.wl(342392401), CInt(RoundValue(GetWidth(Me) * 0.1)), HorizontalAlignment.Left)
+         _watchList.Columns.Add(StringTable.wl(342392401), CInt(Math.Round(Me.Width * 0.1)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadListItems(Me)), StringTable.wl(342392390), CInt(RoundValue(GetWidth(Me) * 0.1)), HorizontalAlignment.Left)
+         _watchList.Columns.Add(StringTable.wl(342392390), CInt(Math.Round(Me.Width * 0.1)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadListItems(Me)), StringTable.wl(342392416), CInt(RoundValue(GetWidth(Me) * 0.15)), HorizontalAlignment.Left)
+         _watchList.Columns.Add(StringTable.wl(342392416), CInt(Math.Round(Me.Width * 0.15)), HorizontalAlignment.Left)
 
       Else
 
          ' Each saved width belongs to the column added at the same position below. Since each
          ' index is read directly, c needs at least fourteen entries and cp at least seven.
-         Dim c() As String = SplitByChars(FormatText(StringTable.wl(342392823), StringTable.wl(342392375)), New Char() {","c})
+         Dim c() As String = FormatText(StringTable.wl(342392823), StringTable.wl(342392375)).Split(New Char() {","c})
 
-         Dim cp() As String = SplitByChars(FormatText(StringTable.wl(342392823), StringTable.wl(342392275)), New Char() {","c})
+         Dim cp() As String = FormatText(StringTable.wl(342392823), StringTable.wl(342392275)).Split(New Char() {","c})
 
-         AddColumn(GetColumns(ReadToolTipText(Me)), StringTable.wl(342392431), ParseInteger(c(0)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.wl(342392431), CInt(c(0)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadToolTipText(Me)), StringTable.wl(342392484), ParseInteger(c(1)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.wl(342392484), CInt(c(1)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadToolTipText(Me)), StringTable.wl(342392446), ParseInteger(c(2)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.wl(342392446), CInt(c(2)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadToolTipText(Me)), StringTable.wl(342392527), ParseInteger(c(3)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.wl(342392527), CInt(c(3)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadToolTipText(Me)), StringTable.wl(342392329), ParseInteger(c(4)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.wl(342392329), CInt(c(4)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadToolTipText(Me)), StringTable.wl(342392450), ParseInteger(c(5)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.wl(342392450), CInt(c(5)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadToolTipText(Me)), StringTable.wl(342392471), ParseInteger(c(6)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.wl(342392471), CInt(c(6)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadToolTipText(Me)), StringTable.wl(342392553), ParseInteger(c(7)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.wl(342392553), CInt(c(7)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadToolTipText(Me)), StringTable.wl(342392503), ParseInteger(c(8)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.wl(342392503), CInt(c(8)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadToolTipText(Me)), StringTable.wl(342392542), ParseInteger(c(9)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.wl(342392542), CInt(c(9)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadToolTipText(Me)), StringTable.wl(342392401), ParseInteger(c(10)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.wl(342392401), CInt(c(10)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadToolTipText(Me)), StringTable.wl(342392390), ParseInteger(c(11)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.wl(342392390), CInt(c(11)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadToolTipText(Me)), StringTable.wl(342392354), ParseInteger(c(12)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.wl(342392354), CInt(c(12)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadToolTipText(Me)), StringTable.wl(342392416), ParseInteger(c(13)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.wl(342392416), CInt(c(13)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadListItems(Me)), StringTable.wl(342392431), ParseInteger(cp(0)), HorizontalAlignment.Left)
+         _watchList.Columns.Add(StringTable.wl(342392431), CInt(cp(0)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadListItems(Me)), StringTable.wl(342392484), ParseInteger(cp(1)), HorizontalAlignment.Left)
+         _watchList.Columns.Add(StringTable.wl(342392484), CInt(cp(1)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadListItems(Me)), StringTable.wl(342392503), ParseInteger(cp(2)), HorizontalAlignment.Left)
+         _watchList.Columns.Add(StringTable.wl(342392503), CInt(cp(2)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadListItems(Me)), StringTable.wl(342392542), ParseInteger(cp(3)), HorizontalAlignment.Left)
+         _watchList.Columns.Add(StringTable.wl(342392542), CInt(cp(3)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadListItems(Me)), StringTable.wl(342392401), ParseInteger(cp(4)), HorizontalAlignment.Left)
+         _watchList.Columns.Add(StringTable.wl(342392401), CInt(cp(4)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadListItems(Me)), StringTable.wl(342392390), ParseInteger(cp(5)), HorizontalAlignment.Left)
+         _watchList.Columns.Add(StringTable.wl(342392390), CInt(cp(5)), HorizontalAlignment.Left)
 
-         AddColumn(GetColumns(ReadListItems(Me)), StringTable.wl(342392416), ParseInteger(cp(6)), HorizontalAlignment.Left)
+         _watchList.Columns.Add(StringTable.wl(342392416), CInt(cp(6)), HorizontalAlignment.Left)
 
       End If
 
@@ -301,25 +301,25 @@ Partial Public NotInheritable Class MainForm2
    ''' thread, so a refresh replaces an unfinished load instead of adding a second one. The two
    ''' loaders run alongside each other.
    ''' </summary>
-   Private Sub OnRefresh(sender As Object, e As EventArgs)
+   Private Sub OnRefresh(sender As Object, e As EventArgs) Handles RefreshTimer.Tick
 
-      If IsThreadAlive(_loadThread) Then
-         AbortThread(_loadThread)
+      If _loadThread.IsAlive Then
+         _loadThread.Abort()
 
       End If
 
       _loadThread = New Thread(AddressOf WireEvents)
 
-      StartThread(_loadThread)
+      _loadThread.Start()
 
-      If IsThreadAlive(_loadThread2) Then
-         AbortThread(_loadThread2)
+      If _loadThread2.IsAlive Then
+         _loadThread2.Abort()
 
       End If
 
       _loadThread2 = New Thread(AddressOf AttachHandler)
 
-      StartThread(_loadThread2)
+      _loadThread2.Start()
 
    End Sub
 
@@ -327,16 +327,16 @@ Partial Public NotInheritable Class MainForm2
    ''' Uses the same restart pattern for the monitor thread, so each tick replaces an unfinished
    ''' monitor run.
    ''' </summary>
-   Private Sub OnMonitorTick(sender As Object, e As EventArgs)
+   Private Sub OnMonitorTick(sender As Object, e As EventArgs) Handles IndexTimer.Tick
 
-      If IsThreadAlive(_monitorThread) Then
-         AbortThread(_monitorThread)
+      If _monitorThread.IsAlive Then
+         _monitorThread.Abort()
 
       End If
 
       _monitorThread = New Thread(AddressOf InvokeWorker)
 
-      StartThread(_monitorThread)
+      _monitorThread.Start()
 
    End Sub
 
@@ -346,7 +346,7 @@ Partial Public NotInheritable Class MainForm2
    ''' </summary>
    Private Sub WireEvents()
 
-      InvokeOnControl(Me, New MonitorCallback(AddressOf OnMonitorTick))
+      Me.Invoke(New EventHandler(AddressOf OnMonitorTick), Me, EventArgs.Empty)
 
    End Sub
 

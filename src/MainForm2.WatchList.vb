@@ -19,7 +19,7 @@ Partial Public NotInheritable Class MainForm2
         End Try
 
         ' The list is filled through InvokeOnControl on this form rather than by a direct call.
-        InvokeOnControl(Me, New PopulateCallback(AddressOf PopulateList))
+        Me.Invoke(New MethodInvoker(AddressOf PopulateList))
     End Sub
 
     ''' <summary>
@@ -48,52 +48,52 @@ Partial Public NotInheritable Class MainForm2
         ' The flag stays True and the four controls stay disabled until every node has produced a
         ' row. See the count check at the end.
         _isClosing = True
-        SetControlEnabled(ReadShadowValue(Me), False)
-        SetControlEnabled(ReadBorderValue(Me), False)
-        SetControlEnabled(ReadPaddingValue(Me), False)
-        SetControlEnabled(ReadMarginValue(Me), False)
-        ClearItems(GetListViewItems(ReadListItems(Me)))
-        SetListOption(ReadListItems(Me), Nothing)
+        _watchEntryButton.Enabled = False
+        _watchStatusButton.Enabled = False
+        _watchEditButton.Enabled = False
+        btnRefresh.Enabled = False
+        _watchList.Items.Clear()
+        _watchList.ListViewItemSorter = Nothing
 
         ' Header indices 0 to 6 match the seven cells each row gets below. Adding a cell needs a
         ' header here too.
-        SetColumnText(GetColumnAt(GetColumns(ReadListItems(Me)), 0), StringTable.GetString(342392431))
-        SetColumnText(GetColumnAt(GetColumns(ReadListItems(Me)), 1), StringTable.GetString(342392484))
-        SetColumnText(GetColumnAt(GetColumns(ReadListItems(Me)), 2), StringTable.GetString(342392503))
-        SetColumnText(GetColumnAt(GetColumns(ReadListItems(Me)), 3), StringTable.GetString(342392542))
-        SetColumnText(GetColumnAt(GetColumns(ReadListItems(Me)), 4), StringTable.GetString(342392401))
-        SetColumnText(GetColumnAt(GetColumns(ReadListItems(Me)), 5), StringTable.GetString(342392390))
-        SetColumnText(GetColumnAt(GetColumns(ReadListItems(Me)), 6), StringTable.GetString(342392416))
+        _watchList.Columns(0).Text = StringTable.GetString(342392431)
+        _watchList.Columns(1).Text = StringTable.GetString(342392484)
+        _watchList.Columns(2).Text = StringTable.GetString(342392503)
+        _watchList.Columns(3).Text = StringTable.GetString(342392542)
+        _watchList.Columns(4).Text = StringTable.GetString(342392401)
+        _watchList.Columns(5).Text = StringTable.GetString(342392390)
+        _watchList.Columns(6).Text = StringTable.GetString(342392416)
 
         _isBusy = False
-        SetListState(ReadListItems(Me), True)
+        _watchList.Visible = True
 
-        root = CType(GetDocumentRoot(Document), XmlElement)
-        _itemNodes = CType(GetChildNodes(root), XmlNodeList)
+        root = Document.DocumentElement
+        _itemNodes = root.ChildNodes
 
         For Each node In _itemNodes
             ' New request and document objects are made for every node, so no response text
             ' carries over between rows.
             pageDoc = CreateObject(StringTable.GetString(342391336), String.Empty)
             pageRequest = CreateObject(StringTable.GetString(342391085), String.Empty)
-            LateSetMember(pageDoc, Nothing, StringTable.GetString(342391832), New Object() {StringTable.GetString(342391849)}, Nothing, Nothing)
+            NewLateBinding.LateSet(pageDoc, Nothing, StringTable.GetString(342391832), New Object() {StringTable.GetString(342391849)}, Nothing, Nothing)
             ' Only the first six characters of the attribute are put into the address. The quote
             ' request below uses the same six.
-            LateCallMember(pageRequest, Nothing, StringTable.GetString(342392189), New Object() {StringTable.GetString(342392072), JoinText(StringTable.GetString(342391253), SubText(GetValue(GetAttribute(GetAttributes(node), StringTable.GetString(342391290))), 0, 6), StringTable.GetString(342391173)), True}, Nothing, Nothing, Nothing, True)
-            LateCallMember(pageRequest, Nothing, StringTable.GetString(342391947), New Object(0) {}, Nothing, Nothing, Nothing, True)
+            NewLateBinding.LateCall(pageRequest, Nothing, StringTable.GetString(342392189), New Object() {StringTable.GetString(342392072), (StringTable.GetString(342391253) & Mid(node.Attributes.GetNamedItem(StringTable.GetString(342391290)).Value, 1, 6) & StringTable.GetString(342391173)), True}, Nothing, Nothing, Nothing, True)
+            NewLateBinding.LateCall(pageRequest, Nothing, StringTable.GetString(342391947), New Object(0) {}, Nothing, Nothing, Nothing, True)
             ' Polls until the state value reaches 4. ProcessMessages keeps the window responding
             ' meanwhile. The wait has no timeout, so a request that never reaches 4 stalls the
             ' loop.
-            Do While LateGetMember(pageRequest, Nothing, StringTable.GetString(342392302), New Object() {}, Nothing, Nothing, Nothing) <> 4
-                ProcessMessages()
+            Do While NewLateBinding.LateGet(pageRequest, Nothing, StringTable.GetString(342392302), New Object() {}, Nothing, Nothing, Nothing) <> 4
+                Application.DoEvents()
             Loop
 
-            pageText = LateGetMember(pageRequest, Nothing, StringTable.GetString(342392247), New Object() {}, Nothing, Nothing, Nothing)
+            pageText = NewLateBinding.LateGet(pageRequest, Nothing, StringTable.GetString(342392247), New Object() {}, Nothing, Nothing, Nothing)
             ' An empty response leaves no page to read, so this node gets no row.
             If pageText <> String.Empty Then
                 writeArgs = New Object() {pageText}
                 writeCopyBack = New Boolean() {True}
-                LateCallMember(pageDoc, Nothing, StringTable.GetString(342391162), writeArgs, Nothing, Nothing, writeCopyBack, True)
+                NewLateBinding.LateCall(pageDoc, Nothing, StringTable.GetString(342391162), writeArgs, Nothing, Nothing, writeCopyBack, True)
                 ' Picks up the argument if the late-bound call passed back a changed value.
                 If writeCopyBack(0) Then pageText = writeArgs(0)
             Else
@@ -101,39 +101,39 @@ Partial Public NotInheritable Class MainForm2
             End If
 
             quoteRequest = CreateObject(StringTable.GetString(342391085), String.Empty)
-            LateCallMember(quoteRequest, Nothing, StringTable.GetString(342392189), New Object() {StringTable.GetString(342392072), JoinText(StringTable.GetString(342391109), SubText(GetValue(GetAttribute(GetAttributes(node), StringTable.GetString(342391290))), 0, 6), StringTable.GetString(342391148)), True}, Nothing, Nothing, Nothing, True)
-            LateCallMember(quoteRequest, Nothing, StringTable.GetString(342391947), New Object(0) {}, Nothing, Nothing, Nothing, True)
-            Do While LateGetMember(quoteRequest, Nothing, StringTable.GetString(342392302), New Object() {}, Nothing, Nothing, Nothing) <> 4
-                ProcessMessages()
+            NewLateBinding.LateCall(quoteRequest, Nothing, StringTable.GetString(342392189), New Object() {StringTable.GetString(342392072), (StringTable.GetString(342391109) & Mid(node.Attributes.GetNamedItem(StringTable.GetString(342391290)).Value, 1, 6) & StringTable.GetString(342391148)), True}, Nothing, Nothing, Nothing, True)
+            NewLateBinding.LateCall(quoteRequest, Nothing, StringTable.GetString(342391947), New Object(0) {}, Nothing, Nothing, Nothing, True)
+            Do While NewLateBinding.LateGet(quoteRequest, Nothing, StringTable.GetString(342392302), New Object() {}, Nothing, Nothing, Nothing) <> 4
+                Application.DoEvents()
             Loop
 
-            quoteText = LateGetMember(quoteRequest, Nothing, StringTable.GetString(342392247), New Object() {}, Nothing, Nothing, Nothing).ToString()
+            quoteText = NewLateBinding.LateGet(quoteRequest, Nothing, StringTable.GetString(342392247), New Object() {}, Nothing, Nothing, Nothing).ToString()
             quote = New FundQuote()
             values = New List(Of String)()
 
             ' Quote text of 10 characters or fewer counts as no quote. The row then gets three
             ' placeholder cells instead.
-            If TextLength(quoteText) > 10 Then
+            If Len(quoteText) > 10 Then
                 ' Which page element holds the date depends on element 4: index 8 if it matches,
                 ' otherwise index 7.
-                If MatchText(LateGetMember(LateGetIndex(LateGetMember(pageDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391055)}, Nothing, Nothing, Nothing), New Object() {4}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString(), StringTable.GetString(342391060)) Then
+                If NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(pageDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391055)}, Nothing, Nothing, Nothing), New Object() {4}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString() Like StringTable.GetString(342391060) Then
                     ' Drops the first 6 characters and the last one. For example, 17 characters
                     ' leave the 10 from position 6.
-                    dateText = CStr(SubText(LateGetMember(LateGetIndex(LateGetMember(pageDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391417)}, Nothing, Nothing, Nothing), New Object() {8}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString(), 6, TextLength(LateGetMember(LateGetIndex(LateGetMember(pageDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391417)}, Nothing, Nothing, Nothing), New Object() {8}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString()) - 7))
+                    dateText = Mid(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(pageDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391417)}, Nothing, Nothing, Nothing), New Object() {8}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString(), 7, Len(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(pageDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391417)}, Nothing, Nothing, Nothing), New Object() {8}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString()) - 7)
                 Else
-                    dateText = CStr(SubText(LateGetMember(LateGetIndex(LateGetMember(pageDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391417)}, Nothing, Nothing, Nothing), New Object() {7}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString(), 6, TextLength(LateGetMember(LateGetIndex(LateGetMember(pageDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391417)}, Nothing, Nothing, Nothing), New Object() {7}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString()) - 7))
+                    dateText = Mid(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(pageDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391417)}, Nothing, Nothing, Nothing), New Object() {7}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString(), 7, Len(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(pageDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391417)}, Nothing, Nothing, Nothing), New Object() {7}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString()) - 7)
                 End If
 
                 ' Drops the first 8 and the last 2 characters before parsing. For example, 30
                 ' characters leave the 20 from position 8. The length check above keeps the count
                 ' positive.
-                quoteText = CStr(SubText(ToTextValue(quoteText), 8, TextLength(ToTextValue(quoteText)) - 10))
+                quoteText = Mid(Trim(quoteText), 9, Len(Trim(quoteText)) - 10)
                 Dim serializer As New JavaScriptSerializer()
                 quote = serializer.Deserialize(Of FundQuote)(quoteText)
 
                 ' Both branches add exactly three values, so values(0) to values(2) below always
                 ' exist.
-                If MatchText(quote.gszzl, StringTable.GetString(342391328)) Then
+                If quote.gszzl Like StringTable.GetString(342391328) Then
                     values.Add(quote.gsz)
                     values.Add(quote.gszzl & StringTable.GetString(342392239))
                     values.Add(quote.gztime)
@@ -141,14 +141,14 @@ Partial Public NotInheritable Class MainForm2
                     values.Add(quote.gsz)
                     ' Prefix and suffix are added only when the text does not match the pattern
                     ' checked above.
-                    values.Add(CStr(JoinText(StringTable.GetString(342391939), quote.gszzl, StringTable.GetString(342392239))))
+                    values.Add((StringTable.GetString(342391939) & quote.gszzl & StringTable.GetString(342392239)))
                     values.Add(quote.gztime)
                 End If
             Else
-                If MatchText(LateGetMember(LateGetIndex(LateGetMember(pageDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391055)}, Nothing, Nothing, Nothing), New Object() {4}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString(), StringTable.GetString(342391060)) Then
-                    dateText = CStr(SubText(LateGetMember(LateGetIndex(LateGetMember(pageDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391417)}, Nothing, Nothing, Nothing), New Object() {8}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString(), 6, TextLength(LateGetMember(LateGetIndex(LateGetMember(pageDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391417)}, Nothing, Nothing, Nothing), New Object() {8}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString()) - 7))
+                If NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(pageDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391055)}, Nothing, Nothing, Nothing), New Object() {4}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString() Like StringTable.GetString(342391060) Then
+                    dateText = Mid(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(pageDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391417)}, Nothing, Nothing, Nothing), New Object() {8}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString(), 7, Len(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(pageDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391417)}, Nothing, Nothing, Nothing), New Object() {8}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString()) - 7)
                 Else
-                    dateText = CStr(SubText(LateGetMember(LateGetIndex(LateGetMember(pageDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391417)}, Nothing, Nothing, Nothing), New Object() {7}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString(), 6, TextLength(LateGetMember(LateGetIndex(LateGetMember(pageDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391417)}, Nothing, Nothing, Nothing), New Object() {7}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString()) - 7))
+                    dateText = Mid(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(pageDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391417)}, Nothing, Nothing, Nothing), New Object() {7}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString(), 7, Len(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(pageDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391417)}, Nothing, Nothing, Nothing), New Object() {7}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString()) - 7)
                 End If
 
                 ' Same three-value count as the quote branch, so the cell indices below stay
@@ -158,79 +158,79 @@ Partial Public NotInheritable Class MainForm2
                 values.Add(StringTable.GetString(342391355))
             End If
 
-            item = New ListViewItem(CStr(GetValue(GetAttribute(GetAttributes(node), StringTable.GetString(342391290)))))
-            SetItemStyle(item, False)
+            item = New ListViewItem(node.Attributes.GetNamedItem(StringTable.GetString(342391290)).Value)
+            item.UseItemStyleForSubItems = False
 
-            firstCell = CStr(ToPlainText(LateGetMember(LateGetIndex(LateGetMember(pageDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {1}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing)))
-            AddSubItem(GetSubItems(item), firstCell)
+            firstCell = CStr(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(pageDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {1}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing))
+            item.SubItems.Add(firstCell)
 
-            rateText = CStr(ToPlainText(LateGetMember(LateGetIndex(LateGetMember(pageDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {14}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing)))
+            rateText = CStr(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(pageDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {14}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing))
             ' The separator placed between the date and element 14 depends on whether element 14
             ' matches the pattern.
-            If MatchText(rateText, StringTable.GetString(342391328)) Then
-                rateText = CStr(ToPlainText(AppendText(AppendText(AppendText(AppendText(AppendText(LateGetMember(LateGetIndex(LateGetMember(pageDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {12}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing), StringTable.GetString(342391196)), dateText), StringTable.GetString(342392230)), LateGetMember(LateGetIndex(LateGetMember(pageDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {14}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing)), StringTable.GetString(342391218))))
+            If rateText Like StringTable.GetString(342391328) Then
+                rateText = CStr(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(pageDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {12}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing) & StringTable.GetString(342391196) & dateText & StringTable.GetString(342392230) & NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(pageDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {14}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing) & StringTable.GetString(342391218))
             Else
-                rateText = CStr(ToPlainText(AppendText(AppendText(AppendText(AppendText(AppendText(LateGetMember(LateGetIndex(LateGetMember(pageDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {12}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing), StringTable.GetString(342391196)), dateText), StringTable.GetString(342390957)), LateGetMember(LateGetIndex(LateGetMember(pageDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {14}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing)), StringTable.GetString(342391218))))
+                rateText = CStr(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(pageDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {12}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing) & StringTable.GetString(342391196) & dateText & StringTable.GetString(342390957) & NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(pageDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {14}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing) & StringTable.GetString(342391218))
             End If
-            AddSubItem(GetSubItems(item), rateText)
+            item.SubItems.Add(rateText)
 
-            AddSubItem(GetSubItems(item), values(0))
-            AddSubItem(GetSubItems(item), values(1))
-            AddSubItem(GetSubItems(item), values(2))
+            item.SubItems.Add(values(0))
+            item.SubItems.Add(values(1))
+            item.SubItems.Add(values(2))
 
             ' Nodes with no children get a placeholder in the last column.
-            If GetNodeAt(GetChildNodes(node), 0) IsNot Nothing Then
-                AddSubItem(GetSubItems(item), GetInnerText(GetNodeAt(GetChildNodes(node), 0)))
+            If node.ChildNodes(0) IsNot Nothing Then
+                item.SubItems.Add(node.ChildNodes(0).InnerText)
             Else
-                AddSubItem(GetSubItems(item), StringTable.GetString(342391046))
+                item.SubItems.Add(StringTable.GetString(342391046))
             End If
 
             ' Cell 2 is rateText, because cell 0 is the item text and cell 1 is firstCell.
-            If MatchText(rateText, StringTable.GetString(342391939)) Then
-                SetSubItemForeColor(GetSubItemAt(GetSubItems(item), 2), GetRedColor())
+            If rateText Like StringTable.GetString(342391939) Then
+                item.SubItems(2).ForeColor = Color.Red
             Else
-                SetSubItemForeColor(GetSubItemAt(GetSubItems(item), 2), GetGreenColor())
+                item.SubItems(2).ForeColor = Color.Green
             End If
 
             ' Cells 3 and 4 are values(0) and values(1). If neither pattern matches, they keep the
             ' default colour.
-            If MatchText(values(1), StringTable.GetString(342391939)) Then
-                SetSubItemForeColor(GetSubItemAt(GetSubItems(item), 3), GetRedColor())
-                SetSubItemForeColor(GetSubItemAt(GetSubItems(item), 4), GetRedColor())
-            ElseIf MatchText(values(1), StringTable.GetString(342391328)) Then
-                SetSubItemForeColor(GetSubItemAt(GetSubItems(item), 3), GetGreenColor())
-                SetSubItemForeColor(GetSubItemAt(GetSubItems(item), 4), GetGreenColor())
+            If values(1) Like StringTable.GetString(342391939) Then
+                item.SubItems(3).ForeColor = Color.Red
+                item.SubItems(4).ForeColor = Color.Red
+            ElseIf values(1) Like StringTable.GetString(342391328) Then
+                item.SubItems(3).ForeColor = Color.Green
+                item.SubItems(4).ForeColor = Color.Green
             End If
 
             ' The count is taken before this row is added, so rows at zero-based indices 0, 2, 4
             ' and so on are shaded.
-            If GetItemCount(GetListViewItems(ReadListItems(Me))) Mod 2 = 0 Then
-                For index = 0 To GetSubItemCount(GetSubItems(item)) - 1
-                    SetSubItemBackColor(GetSubItemAt(GetSubItems(item), index), MakeColor(245, 245, 245))
+            If _watchList.Items.Count Mod 2 = 0 Then
+                For index = 0 To item.SubItems.Count - 1
+                    item.SubItems(index).BackColor = Color.FromArgb(245, 245, 245)
                 Next
             End If
 
-            AddItem(GetListViewItems(ReadListItems(Me)), item)
+            _watchList.Items.Add(item)
             ' Scrolls to each row as it is added, so progress stays visible.
-            RevealItem(GetItemAt(GetListViewItems(ReadListItems(Me)), GetItemCount(GetListViewItems(ReadListItems(Me))) - 1))
+            _watchList.Items(_watchList.Items.Count - 1).EnsureVisible()
         Next
 
         ' Reveals the row at index Mode once, then resets Mode to -1 so it is not applied again.
         ' Both conditions are evaluated because And does not short-circuit.
-        If Mode > -1 And GetItemCount(GetListViewItems(ReadListItems(Me))) > Mode Then
-            RevealItem(GetItemAt(GetListViewItems(ReadListItems(Me)), Mode))
+        If Mode > -1 And _watchList.Items.Count > Mode Then
+            _watchList.Items(Mode).EnsureVisible()
             Mode = -1
         End If
 
         ' Leaves the controls disabled and the flag set if any node failed to add a row.
-        If GetItemCount(GetListViewItems(ReadListItems(Me))) <> GetNodeCount(_itemNodes) Then
+        If _watchList.Items.Count <> _itemNodes.Count Then
             Return
         End If
 
-        SetControlEnabled(ReadShadowValue(Me), True)
-        SetControlEnabled(ReadBorderValue(Me), True)
-        SetControlEnabled(ReadPaddingValue(Me), True)
-        SetControlEnabled(ReadMarginValue(Me), True)
+        _watchEntryButton.Enabled = True
+        _watchStatusButton.Enabled = True
+        _watchEditButton.Enabled = True
+        btnRefresh.Enabled = True
         _isClosing = False
     End Sub
 
@@ -238,6 +238,6 @@ Partial Public NotInheritable Class MainForm2
     ''' Passes RefreshQuotes to InvokeOnControl on this form.
     ''' </summary>
     Private Sub AttachHandler()
-        InvokeOnControl(Me, New CompletionCallback(AddressOf RefreshQuotes))
+        Me.Invoke(New MethodInvoker(AddressOf RefreshQuotes))
     End Sub
 End Class

@@ -9,10 +9,10 @@ Public Class SettingsTabTests
         File.Delete(SettingsStoreTests.SettingsPath)
         Using form As New MainForm2()
             form.Location = New Drawing.Point(120, 45)
-            SettingsStoreTests.Click(form.EnableCheck)
+            SettingsStoreTests.Click(form.AlwaysOnTopCheck)
             Assert.Equal("True", SettingsStoreTests.Run(form, "FormatText", SettingsStoreTests.Section, "342392592"))
             Assert.True(form.TopMost)
-            SettingsStoreTests.Click(form.VerboseCheck)
+            SettingsStoreTests.Click(form.RememberPositionCheck)
             Assert.Equal("True", SettingsStoreTests.Run(form, "FormatText", SettingsStoreTests.Section, "342392694"))
             Assert.Equal("120342392181" & "45", SettingsStoreTests.Run(form, "FormatText", SettingsStoreTests.Section, "342392679"))
         End Using

@@ -6,7 +6,7 @@ Public Class WatchListDetailsTests
     <Fact>
     Public Sub DetailsWithNoRowDoesNothing()
         Using form As New MainForm2()
-            Dim details As Button = CType(GetType(MainForm2).GetMethod("ReadAnchorValue", BindingFlags.Static Or BindingFlags.NonPublic).Invoke(Nothing, {form}), Button)
+            Dim details As Button = CType(GetType(MainForm2).GetProperty("_watchDetailsButton", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(form), Button)
             SettingsStoreTests.Click(details)
         End Using
     End Sub

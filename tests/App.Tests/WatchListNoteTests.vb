@@ -9,7 +9,7 @@ Public Class WatchListNoteTests
 
     <Fact>
     Public Sub OkSavesTheWatchListToTheFileItIsLoadedFrom()
-        Dim main As MainForm2 = FormHelpers.GetForms().MainForm2
+        Dim main As MainForm2 = My.MyProject.Forms.MainForm2
         Dim file As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString() & ".xml")
         main.Config.XmlPath = file
         main.Document = New XmlDocument()
