@@ -3,15 +3,12 @@ Partial NotInheritable Class MainForm2
 
     Friend WithEvents HoldingsDetailsButton As System.Windows.Forms.Button
     Friend WithEvents HoldingsNoteButton As System.Windows.Forms.Button
-    Friend WithEvents SaveButton As System.Windows.Forms.Button
-    Friend WithEvents CancelButton As System.Windows.Forms.Button
     Friend WithEvents IndexPanel As System.Windows.Forms.Panel
     Friend WithEvents FifthIndexLabel As System.Windows.Forms.Label
     Friend WithEvents FourthIndexLabel As System.Windows.Forms.Label
     Friend WithEvents ThirdIndexLabel As System.Windows.Forms.Label
     Friend WithEvents SecondIndexLabel As System.Windows.Forms.Label
     Friend WithEvents FirstIndexLabel As System.Windows.Forms.Label
-    Friend WithEvents FooterPanel As System.Windows.Forms.Panel
     Friend WithEvents TotalProfitLabel As System.Windows.Forms.Label
     Friend WithEvents TotalChangeLabel As System.Windows.Forms.Label
     Friend WithEvents TotalMarketValueLabel As System.Windows.Forms.Label

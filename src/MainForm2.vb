@@ -30,13 +30,11 @@ Partial Public NotInheritable Class MainForm2
     Dim _exportThread As Threading.Thread
     Dim _loadThread2 As Threading.Thread
     Dim _monitorThread As Threading.Thread
-    Dim _nameColumn As ColumnHeader
     Private _components As System.ComponentModel.IContainer
     Private _holdingsPanel As Panel
     Private _holdingsGroup As GroupBox
     Private WithEvents _holdingsList As ListView
     Private _holdingsAddButton As Button
-    Private _leftStatusLabel As Label
     Private WithEvents _holdingsDeleteButton As Button
     Private _holdingsStatusButton As Button
     Private _holdingsEditButton As Button
@@ -50,17 +48,9 @@ Partial Public NotInheritable Class MainForm2
     Private WithEvents _holdingsRefreshButton As Button
     Friend WithEvents btnRefresh As Button
     Private WithEvents _watchDetailsButton As Button
-    Private _bottomPanel As Panel
-    Private _heightLabel As Label
     Private _totalDifferenceLabel As Label
     Private _settingsPanel As Panel
-    Private _formatLabel As Label
-    Private _formatComboBox As ComboBox
-    Private _sizeComboBox As ComboBox
-    Private _sizeLabel As Label
     Private WithEvents _watchNoteButton As Button
-    Private _qualityComboBox As ComboBox
-    Private _qualityLabel As Label
 
     Public Sub New()
         InitializeComponent()
