@@ -10,14 +10,14 @@ Partial Public NotInheritable Class MainForm2
         Dim columnWidths As String
         Dim itemWidths As String
 
-        If FormatText(StringTable.wl(342392823), StringTable.wl(342392694)) = StringTable.wl(342392724) Then
-            ResolveValue(StringTable.wl(342392823), StringTable.wl(342392679), (CStr(Me.Location.X) & StringTable.wl(342392181) & CStr(Me.Location.Y)))
-            ResolveValue(StringTable.wl(342392823), StringTable.wl(342392581), (CStr(Me.Size.Width) & StringTable.wl(342392181) & CStr(Me.Size.Height)))
+        If FormatText(StringTable.GetString(342392823), StringTable.GetString(342392694)) = StringTable.GetString(342392724) Then
+            ResolveValue(StringTable.GetString(342392823), StringTable.GetString(342392679), (CStr(Me.Location.X) & StringTable.GetString(342392181) & CStr(Me.Location.Y)))
+            ResolveValue(StringTable.GetString(342392823), StringTable.GetString(342392581), (CStr(Me.Size.Width) & StringTable.GetString(342392181) & CStr(Me.Size.Height)))
         End If
 
         ' Position and size are saved before this check, so turning off only this setting still
         ' keeps them.
-        If FormatText(StringTable.wl(342392823), StringTable.wl(342392705)) <> StringTable.wl(342392724) Then
+        If FormatText(StringTable.GetString(342392823), StringTable.GetString(342392705)) <> StringTable.GetString(342392724) Then
             Return
         End If
 
@@ -26,18 +26,18 @@ Partial Public NotInheritable Class MainForm2
 
         ' Always reads fourteen widths, whatever the first list's actual column count.
         For i As Integer = 0 To 13
-            columnWidths = columnWidths & CStr(_holdingsList.Columns(i).Width) & StringTable.wl(342392181)
+            columnWidths = columnWidths & CStr(_holdingsList.Columns(i).Width) & StringTable.GetString(342392181)
         Next
         columnWidths = Mid(columnWidths, 1, Len(columnWidths) - 1)
 
         ' Always reads seven widths for the second list.
         For j As Integer = 0 To 6
-            itemWidths = itemWidths & CStr(_watchList.Columns(j).Width) & StringTable.wl(342392181)
+            itemWidths = itemWidths & CStr(_watchList.Columns(j).Width) & StringTable.GetString(342392181)
         Next
         itemWidths = Mid(itemWidths, 1, Len(itemWidths) - 1)
 
-        ResolveValue(StringTable.wl(342392823), StringTable.wl(342392375), columnWidths)
-        ResolveValue(StringTable.wl(342392823), StringTable.wl(342392275), itemWidths)
+        ResolveValue(StringTable.GetString(342392823), StringTable.GetString(342392375), columnWidths)
+        ResolveValue(StringTable.GetString(342392823), StringTable.GetString(342392275), itemWidths)
     End Sub
 
     Private Sub OnFormLoad(sender As Object, e As System.EventArgs) Handles MyBase.FormClosed

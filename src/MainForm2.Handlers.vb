@@ -10,7 +10,7 @@ Partial Public NotInheritable Class MainForm2
             Return
         End If
         _holdingsList.Focus()
-        If MsgBox(StringTable.Lookup(342390118), MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation, StringTable.Lookup(342390141)) <> MsgBoxResult.Yes Then
+        If MsgBox(StringTable.GetString(342390118), MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation, StringTable.GetString(342390141)) <> MsgBoxResult.Yes Then
             Return
         End If
         ' The first selected index is captured before any entry is removed.
@@ -22,12 +22,12 @@ Partial Public NotInheritable Class MainForm2
             For Each item As ListViewItem In _holdingsList.SelectedItems
                 Dim root As Object = SettingsDocument.DocumentElement
                 Dim name As String = item.Text
-                Dim path As String = StringTable.Lookup(342390440) & name & StringTable.Lookup(342390354)
+                Dim path As String = StringTable.GetString(342390440) & name & StringTable.GetString(342390354)
                 Dim node As XmlNode = SettingsDocument.SelectSingleNode(path)
                 root.RemoveChild(node)
             Next
         Catch ex As Exception
-            MsgBox(StringTable.Lookup(342390030) & ex.Message, MsgBoxStyle.Exclamation, StringTable.Lookup(342391453))
+            MsgBox(StringTable.GetString(342390030) & ex.Message, MsgBoxStyle.Exclamation, StringTable.GetString(342391453))
         End Try
         ' The save below runs even when the removal loop above threw, so entries removed before
         ' the failure are still written out.
@@ -36,11 +36,11 @@ Partial Public NotInheritable Class MainForm2
         ' The path goes in through a by-reference argument of a late-bound call, and copyBack(0)
         ' reports whether the callee changed it. Only then is the new value copied back into
         ' Config.DocumentPath.
-        NewLateBinding.LateCall(SettingsDocument, Nothing, StringTable.Lookup(342390374), args, Nothing, Nothing, copyBack, True)
+        NewLateBinding.LateCall(SettingsDocument, Nothing, StringTable.GetString(342390374), args, Nothing, Nothing, copyBack, True)
         If copyBack(0) Then
             Config.DocumentPath = args(0)
         End If
-        MsgBox(StringTable.Lookup(342390095), MsgBoxStyle.Information, StringTable.Lookup(342391453))
+        MsgBox(StringTable.GetString(342390095), MsgBoxStyle.Information, StringTable.GetString(342391453))
         _holdingsRefreshButton.Enabled = True
         _holdingsRefreshButton.PerformClick()
     End Sub
@@ -54,7 +54,7 @@ Partial Public NotInheritable Class MainForm2
         ' The title comes from column 1 and the label wraps column 0 between two strings. The edit
         ' and status handlers follow the same pattern.
         My.Forms.DigitEntryForm.Text = _watchList.FocusedItem.SubItems(1).Text
-        My.Forms.DigitEntryForm.ResultLabel.Text = StringTable.Lookup(342390329) & _watchList.FocusedItem.SubItems(0).Text & StringTable.Lookup(342390241)
+        My.Forms.DigitEntryForm.ResultLabel.Text = StringTable.GetString(342390329) & _watchList.FocusedItem.SubItems(0).Text & StringTable.GetString(342390241)
         My.Forms.DigitEntryForm.ShowDialog()
     End Sub
 
@@ -64,7 +64,7 @@ Partial Public NotInheritable Class MainForm2
             Return
         End If
         My.Forms.EditForm.Text = _watchList.FocusedItem.SubItems(1).Text
-        My.Forms.EditForm.EditLabel.Text = StringTable.Lookup(342390252) & _watchList.FocusedItem.SubItems(0).Text & StringTable.Lookup(342390241)
+        My.Forms.EditForm.EditLabel.Text = StringTable.GetString(342390252) & _watchList.FocusedItem.SubItems(0).Text & StringTable.GetString(342390241)
         My.Forms.EditForm.ShowDialog()
     End Sub
 
@@ -74,7 +74,7 @@ Partial Public NotInheritable Class MainForm2
             Return
         End If
         My.Forms.StatusForm.Text = _watchList.FocusedItem.SubItems(1).Text
-        My.Forms.StatusForm.StatusLabel.Text = StringTable.Lookup(342390167) & _watchList.FocusedItem.SubItems(0).Text & StringTable.Lookup(342390241)
+        My.Forms.StatusForm.StatusLabel.Text = StringTable.GetString(342390167) & _watchList.FocusedItem.SubItems(0).Text & StringTable.GetString(342390241)
         My.Forms.StatusForm.ShowDialog()
     End Sub
 
@@ -88,7 +88,7 @@ Partial Public NotInheritable Class MainForm2
         If _watchList.Items.Count <= 0 Then
             Return
         End If
-        My.Forms.SettingsForm.Text = StringTable.Lookup(342390082) & _watchList.FocusedItem.SubItems(1).Text
+        My.Forms.SettingsForm.Text = StringTable.GetString(342390082) & _watchList.FocusedItem.SubItems(1).Text
         ' The value field is made read-only before it is filled with column 0; column 6 fills the
         ' data field.
         My.Forms.SettingsForm.NumericInput.ReadOnly = True
@@ -128,7 +128,7 @@ Partial Public NotInheritable Class MainForm2
             Return
         End If
         ' Only the first six characters of column 0 go into the link.
-        Process.Start(StringTable.Lookup(342391253) & Mid(_watchList.FocusedItem.SubItems(0).Text, 1, 6) & StringTable.Lookup(342391173))
+        Process.Start(StringTable.GetString(342391253) & Mid(_watchList.FocusedItem.SubItems(0).Text, 1, 6) & StringTable.GetString(342391173))
     End Sub
 
     Private Function FormatText(ByVal section As String, ByVal key As String) As String
@@ -139,7 +139,7 @@ Partial Public NotInheritable Class MainForm2
         ' This capacity must match the buffer length built from it.
         size = 255
         buffer = Space(size)
-        path = Application.StartupPath & StringTable.Lookup(342390049)
+        path = Application.StartupPath & StringTable.GetString(342390049)
         Dim defaultValue As String = String.Empty
         ' The result is the number of characters copied into the 255-space buffer. The buffer is
         ' cut to that length, so "30" comes back as a two-character string. A missing key and an
@@ -155,11 +155,11 @@ Partial Public NotInheritable Class MainForm2
 
     Private Function ResolveValue(ByVal section As String, ByVal key As String, ByVal value As String) As String
         Dim path As String
-        path = Application.StartupPath & StringTable.Lookup(342390049)
+        path = Application.StartupPath & StringTable.GetString(342390049)
         ' A zero return means the write failed; the message then carries the last Win32 error
         ' code.
         If TextParser.ProfileString(section, key, value, path) = 0 Then
-            MsgBox(StringTable.Lookup(342390071) & CStr(Err.LastDllError))
+            MsgBox(StringTable.GetString(342390071) & CStr(Err.LastDllError))
         End If
         ' The result is always Nothing; callers learn of failure only through the message box
         ' shown above.
@@ -169,22 +169,22 @@ Partial Public NotInheritable Class MainForm2
     Private Sub ExportEntriesToFile(ByVal sender As Object, ByVal e As EventArgs) Handles AlwaysOnTopCheck.Click
         Try
             ' The flag is written first, then applied to the window from the same check box.
-            ResolveValue(StringTable.Lookup(342392823), StringTable.Lookup(342392592), CStr(AlwaysOnTopCheck.Checked))
+            ResolveValue(StringTable.GetString(342392823), StringTable.GetString(342392592), CStr(AlwaysOnTopCheck.Checked))
             Me.TopMost = AlwaysOnTopCheck.Checked
         Catch ex As Exception
-            MsgBox(StringTable.Lookup(342389956) & ex.Message, MsgBoxStyle.Critical, StringTable.Lookup(342391453))
+            MsgBox(StringTable.GetString(342389956) & ex.Message, MsgBoxStyle.Critical, StringTable.GetString(342391453))
         End Try
     End Sub
 
     Private Sub SaveWindowSize(ByVal sender As Object, ByVal e As EventArgs) Handles RememberPositionCheck.Click
         Try
-            ResolveValue(StringTable.Lookup(342392823), StringTable.Lookup(342392694), CStr(RememberPositionCheck.Checked))
+            ResolveValue(StringTable.GetString(342392823), StringTable.GetString(342392694), CStr(RememberPositionCheck.Checked))
             ' Both values are stored as the two numbers joined by the separator; X=100, Y=50 gives
             ' 100, the separator, then 50.
-            ResolveValue(StringTable.Lookup(342392823), StringTable.Lookup(342392679), (CStr(Me.Location.X) & StringTable.Lookup(342392181) & CStr(Me.Location.Y)))
-            ResolveValue(StringTable.Lookup(342392823), StringTable.Lookup(342392581), (CStr(Me.Size.Width) & StringTable.Lookup(342392181) & CStr(Me.Size.Height)))
+            ResolveValue(StringTable.GetString(342392823), StringTable.GetString(342392679), (CStr(Me.Location.X) & StringTable.GetString(342392181) & CStr(Me.Location.Y)))
+            ResolveValue(StringTable.GetString(342392823), StringTable.GetString(342392581), (CStr(Me.Size.Width) & StringTable.GetString(342392181) & CStr(Me.Size.Height)))
         Catch ex As Exception
-            MsgBox(StringTable.Lookup(342389956) & ex.Message, MsgBoxStyle.Critical, StringTable.Lookup(342391453))
+            MsgBox(StringTable.GetString(342389956) & ex.Message, MsgBoxStyle.Critical, StringTable.GetString(342391453))
         End Try
     End Sub
 
@@ -197,59 +197,59 @@ Partial Public NotInheritable Class MainForm2
             ' The loops expect at least 14 columns here and 7 in the second list. A shorter list
             ' ends in the catch below, before anything is written.
             For i = 0 To 13
-                primaryWidths = primaryWidths & CStr(_holdingsList.Columns(i).Width) & StringTable.Lookup(342392181)
+                primaryWidths = primaryWidths & CStr(_holdingsList.Columns(i).Width) & StringTable.GetString(342392181)
             Next
             ' This drops exactly one trailing character, so it strips the separator only when that
             ' separator is one character long.
             primaryWidths = Mid(primaryWidths, 1, Len(primaryWidths) - 1)
             For j = 0 To 6
-                secondaryWidths = secondaryWidths & CStr(_watchList.Columns(j).Width) & StringTable.Lookup(342392181)
+                secondaryWidths = secondaryWidths & CStr(_watchList.Columns(j).Width) & StringTable.GetString(342392181)
             Next
             secondaryWidths = Mid(secondaryWidths, 1, Len(secondaryWidths) - 1)
-            ResolveValue(StringTable.Lookup(342392823), StringTable.Lookup(342392705), CStr(RememberColumnsCheck.Checked))
-            ResolveValue(StringTable.Lookup(342392823), StringTable.Lookup(342392375), primaryWidths)
-            ResolveValue(StringTable.Lookup(342392823), StringTable.Lookup(342392275), secondaryWidths)
+            ResolveValue(StringTable.GetString(342392823), StringTable.GetString(342392705), CStr(RememberColumnsCheck.Checked))
+            ResolveValue(StringTable.GetString(342392823), StringTable.GetString(342392375), primaryWidths)
+            ResolveValue(StringTable.GetString(342392823), StringTable.GetString(342392275), secondaryWidths)
             ' This runs only after all three keys are written.
             Me.LoadColumns()
         Catch ex As Exception
-            MsgBox(StringTable.Lookup(342389956) & ex.Message, MsgBoxStyle.Critical, StringTable.Lookup(342391453))
+            MsgBox(StringTable.GetString(342389956) & ex.Message, MsgBoxStyle.Critical, StringTable.GetString(342391453))
         End Try
     End Sub
 
     Private Sub RunTimedRefresh(ByVal sender As Object, ByVal e As EventArgs) Handles RefreshIntervalCombo.SelectionChangeCommitted
         Try
-            ResolveValue(StringTable.Lookup(342392823), StringTable.Lookup(342392739), RefreshIntervalCombo.Text)
+            ResolveValue(StringTable.GetString(342392823), StringTable.GetString(342392739), RefreshIntervalCombo.Text)
             If CDbl(RefreshIntervalCombo.Text) <> 0 Then
                 RefreshTimer.Enabled = True
                 ' The interval is read back from the INI key just written, not from the combo
                 ' text. Seconds become milliseconds, so 2.5 gives 2500. The key is written before
                 ' the text is parsed, so text that fails to parse is still stored.
-                RefreshTimer.Interval = CInt(Math.Round(CDbl(FormatText(StringTable.Lookup(342392823), StringTable.Lookup(342392739))) * 1000))
+                RefreshTimer.Interval = CInt(Math.Round(CDbl(FormatText(StringTable.GetString(342392823), StringTable.GetString(342392739))) * 1000))
             Else
                 RefreshTimer.Enabled = False
             End If
         Catch ex As Exception
-            MsgBox(StringTable.Lookup(342389956) & ex.Message, MsgBoxStyle.Critical, StringTable.Lookup(342391453))
+            MsgBox(StringTable.GetString(342389956) & ex.Message, MsgBoxStyle.Critical, StringTable.GetString(342391453))
         End Try
     End Sub
 
     Private Sub RunTimedCheck(ByVal sender As Object, ByVal e As EventArgs) Handles IndexIntervalCombo.SelectionChangeCommitted
         Try
-            ResolveValue(StringTable.Lookup(342392823), StringTable.Lookup(342392649), IndexIntervalCombo.Text)
+            ResolveValue(StringTable.GetString(342392823), StringTable.GetString(342392649), IndexIntervalCombo.Text)
             If CDbl(IndexIntervalCombo.Text) <> 0 Then
                 IndexTimer.Enabled = True
-                IndexTimer.Interval = CInt(Math.Round(CDbl(FormatText(StringTable.Lookup(342392823), StringTable.Lookup(342392649))) * 1000))
+                IndexTimer.Interval = CInt(Math.Round(CDbl(FormatText(StringTable.GetString(342392823), StringTable.GetString(342392649))) * 1000))
             Else
                 IndexTimer.Enabled = False
             End If
         Catch ex As Exception
-            MsgBox(StringTable.Lookup(342389956) & ex.Message, MsgBoxStyle.Critical, StringTable.Lookup(342391453))
+            MsgBox(StringTable.GetString(342389956) & ex.Message, MsgBoxStyle.Critical, StringTable.GetString(342391453))
         End Try
     End Sub
 
     Private Sub ManageWorkerThreads(ByVal sender As Object, ByVal e As EventArgs) Handles FontSizeCombo.SelectionChangeCommitted
         Try
-            ResolveValue(StringTable.Lookup(342392823), StringTable.Lookup(342392766), FontSizeCombo.Text)
+            ResolveValue(StringTable.GetString(342392823), StringTable.GetString(342392766), FontSizeCombo.Text)
             ' RefreshInterval is set before the worker threads are restarted below.
             RefreshInterval = CInt(FontSizeCombo.Text)
             Me.UpdateFonts()
@@ -266,33 +266,33 @@ Partial Public NotInheritable Class MainForm2
             _monitor = New Thread(AddressOf LoadSettings)
             _monitor.Start()
         Catch ex As Exception
-            MsgBox(StringTable.Lookup(342389956) & ex.Message, MsgBoxStyle.Critical, StringTable.Lookup(342391453))
+            MsgBox(StringTable.GetString(342389956) & ex.Message, MsgBoxStyle.Critical, StringTable.GetString(342391453))
         End Try
     End Sub
 
     Private Sub RunStartupSequence(ByVal sender As Object, ByVal e As EventArgs) Handles ResetButton.Click
         Try
-            ResolveValue(StringTable.Lookup(342392823), StringTable.Lookup(342392592), StringTable.Lookup(342392624))
+            ResolveValue(StringTable.GetString(342392823), StringTable.GetString(342392592), StringTable.GetString(342392624))
             ' The key is written first; the window and both check boxes are then cleared to match
             ' the reset.
             Me.TopMost = False
             AlwaysOnTopCheck.Checked = False
             RememberPositionCheck.Checked = False
-            ResolveValue(StringTable.Lookup(342392823), StringTable.Lookup(342392694), CStr(RememberPositionCheck.Checked))
+            ResolveValue(StringTable.GetString(342392823), StringTable.GetString(342392694), CStr(RememberPositionCheck.Checked))
             RememberColumnsCheck.Checked = False
-            ResolveValue(StringTable.Lookup(342392823), StringTable.Lookup(342392705), CStr(RememberColumnsCheck.Checked))
+            ResolveValue(StringTable.GetString(342392823), StringTable.GetString(342392705), CStr(RememberColumnsCheck.Checked))
             Me.LoadColumns()
             ' The INI keys get values from the string table, while the controls are set to 30, 60
             ' and 10. The timers therefore get 30000 ms and 60000 ms, taken from the combo text.
-            ResolveValue(StringTable.Lookup(342392823), StringTable.Lookup(342392739), StringTable.Lookup(342389997))
+            ResolveValue(StringTable.GetString(342392823), StringTable.GetString(342392739), StringTable.GetString(342389997))
             RefreshIntervalCombo.Text = CStr(30)
             RefreshTimer.Enabled = True
             RefreshTimer.Interval = CInt(Math.Round(CDbl(RefreshIntervalCombo.Text) * 1000))
-            ResolveValue(StringTable.Lookup(342392823), StringTable.Lookup(342392649), StringTable.Lookup(342389983))
+            ResolveValue(StringTable.GetString(342392823), StringTable.GetString(342392649), StringTable.GetString(342389983))
             IndexIntervalCombo.Text = CStr(60)
             IndexTimer.Enabled = True
             IndexTimer.Interval = CInt(Math.Round(CDbl(IndexIntervalCombo.Text) * 1000))
-            ResolveValue(StringTable.Lookup(342392823), StringTable.Lookup(342392766), StringTable.Lookup(342389988))
+            ResolveValue(StringTable.GetString(342392823), StringTable.GetString(342392766), StringTable.GetString(342389988))
             FontSizeCombo.Text = CStr(10)
             RefreshInterval = 10
             Me.UpdateFonts()
@@ -306,9 +306,9 @@ Partial Public NotInheritable Class MainForm2
             End If
             _monitor = New Thread(AddressOf LoadSettings)
             _monitor.Start()
-            MsgBox(StringTable.Lookup(342390010), MsgBoxStyle.Information, StringTable.Lookup(342391453))
+            MsgBox(StringTable.GetString(342390010), MsgBoxStyle.Information, StringTable.GetString(342391453))
         Catch ex As Exception
-            MsgBox(StringTable.Lookup(342389905) & ex.Message, MsgBoxStyle.Critical, StringTable.Lookup(342391453))
+            MsgBox(StringTable.GetString(342389905) & ex.Message, MsgBoxStyle.Critical, StringTable.GetString(342391453))
         End Try
     End Sub
 End Class

@@ -35,20 +35,20 @@ Partial Public NotInheritable Class MainForm2
         _holdingsRefreshButton.Enabled = False
         _holdingsList.Items.Clear()
         _holdingsList.ListViewItemSorter = Nothing
-        _holdingsList.Columns(0).Text = StringTable.GetText(342392431)
-        _holdingsList.Columns(1).Text = StringTable.GetText(342392484)
-        _holdingsList.Columns(2).Text = StringTable.GetText(342392446)
-        _holdingsList.Columns(3).Text = StringTable.GetText(342392527)
-        _holdingsList.Columns(4).Text = StringTable.GetText(342392329)
-        _holdingsList.Columns(5).Text = StringTable.GetText(342392450)
-        _holdingsList.Columns(6).Text = StringTable.GetText(342392471)
-        _holdingsList.Columns(7).Text = StringTable.GetText(342392553)
-        _holdingsList.Columns(8).Text = StringTable.GetText(342392503)
-        _holdingsList.Columns(9).Text = StringTable.GetText(342392542)
-        _holdingsList.Columns(10).Text = StringTable.GetText(342392401)
-        _holdingsList.Columns(11).Text = StringTable.GetText(342392390)
-        _holdingsList.Columns(12).Text = StringTable.GetText(342392354)
-        _holdingsList.Columns(13).Text = StringTable.GetText(342392416)
+        _holdingsList.Columns(0).Text = StringTable.GetString(342392431)
+        _holdingsList.Columns(1).Text = StringTable.GetString(342392484)
+        _holdingsList.Columns(2).Text = StringTable.GetString(342392446)
+        _holdingsList.Columns(3).Text = StringTable.GetString(342392527)
+        _holdingsList.Columns(4).Text = StringTable.GetString(342392329)
+        _holdingsList.Columns(5).Text = StringTable.GetString(342392450)
+        _holdingsList.Columns(6).Text = StringTable.GetString(342392471)
+        _holdingsList.Columns(7).Text = StringTable.GetString(342392553)
+        _holdingsList.Columns(8).Text = StringTable.GetString(342392503)
+        _holdingsList.Columns(9).Text = StringTable.GetString(342392542)
+        _holdingsList.Columns(10).Text = StringTable.GetString(342392401)
+        _holdingsList.Columns(11).Text = StringTable.GetString(342392390)
+        _holdingsList.Columns(12).Text = StringTable.GetString(342392354)
+        _holdingsList.Columns(13).Text = StringTable.GetString(342392416)
         _isLoaded = False
         _holdingsList.Visible = True
 
@@ -60,39 +60,39 @@ Partial Public NotInheritable Class MainForm2
         For Each xjz In _settingsNodes
             ' Fresh objects are created for every fund, so nothing from the previous fund's page
             ' or response carries over.
-            htmlDoc = CreateObject(StringTable.GetText(342391336), String.Empty)
-            historyRequest = CreateObject(StringTable.GetText(342391085), String.Empty)
-            NewLateBinding.LateSet(htmlDoc, Nothing, StringTable.GetText(342391832), New Object() {StringTable.GetText(342391849)}, Nothing, Nothing)
-            NewLateBinding.LateCall(historyRequest, Nothing, StringTable.GetText(342392189), New Object() {StringTable.GetText(342392072), (StringTable.GetText(342391253) & Mid(xjz.Attributes.GetNamedItem(StringTable.GetText(342391290)).Value, 1, 6) & StringTable.GetText(342391173)), True}, Nothing, Nothing, Nothing, True)
-            NewLateBinding.LateCall(historyRequest, Nothing, StringTable.GetText(342391947), New Object(0) {}, Nothing, Nothing, Nothing, True)
+            htmlDoc = CreateObject(StringTable.GetString(342391336), String.Empty)
+            historyRequest = CreateObject(StringTable.GetString(342391085), String.Empty)
+            NewLateBinding.LateSet(htmlDoc, Nothing, StringTable.GetString(342391832), New Object() {StringTable.GetString(342391849)}, Nothing, Nothing)
+            NewLateBinding.LateCall(historyRequest, Nothing, StringTable.GetString(342392189), New Object() {StringTable.GetString(342392072), (StringTable.GetString(342391253) & Mid(xjz.Attributes.GetNamedItem(StringTable.GetString(342391290)).Value, 1, 6) & StringTable.GetString(342391173)), True}, Nothing, Nothing, Nothing, True)
+            NewLateBinding.LateCall(historyRequest, Nothing, StringTable.GetString(342391947), New Object(0) {}, Nothing, Nothing, Nothing, True)
             ' Spins until the request reports state 4, pumping messages so the form keeps
             ' painting. There is no timeout or retry limit: only state 4 ends the loop, and the
             ' same holds for the second request.
-            While NewLateBinding.LateGet(historyRequest, Nothing, StringTable.GetText(342392302), New Object() {}, Nothing, Nothing, Nothing) <> 4
+            While NewLateBinding.LateGet(historyRequest, Nothing, StringTable.GetString(342392302), New Object() {}, Nothing, Nothing, Nothing) <> 4
                 Application.DoEvents()
             End While
-            responseText = NewLateBinding.LateGet(historyRequest, Nothing, StringTable.GetText(342392247), New Object() {}, Nothing, Nothing, Nothing)
+            responseText = NewLateBinding.LateGet(historyRequest, Nothing, StringTable.GetString(342392247), New Object() {}, Nothing, Nothing, Nothing)
             If responseText <> String.Empty Then
                 Result = New Object() {responseText}
                 CollectedTypes = New Boolean() {True}
                 ' A late-bound call may write back into its argument array. responseText is
                 ' replaced only when the call reports that copy-back took place, and the call is
                 ' skipped for an empty response.
-                NewLateBinding.LateCall(htmlDoc, Nothing, StringTable.GetText(342391162), Result, Nothing, Nothing, CollectedTypes, True)
+                NewLateBinding.LateCall(htmlDoc, Nothing, StringTable.GetString(342391162), Result, Nothing, Nothing, CollectedTypes, True)
                 If CollectedTypes(0) Then
                     responseText = Result(0)
                 End If
             End If
 
-            quoteRequest = CreateObject(StringTable.GetText(342391085), String.Empty)
+            quoteRequest = CreateObject(StringTable.GetString(342391085), String.Empty)
             ' Only the first six characters of the code attribute go into both request addresses.
             ' The row itself shows the full attribute.
-            NewLateBinding.LateCall(quoteRequest, Nothing, StringTable.GetText(342392189), New Object() {StringTable.GetText(342392072), (StringTable.GetText(342391109) & Mid(xjz.Attributes.GetNamedItem(StringTable.GetText(342391290)).Value, 1, 6) & StringTable.GetText(342391148)), True}, Nothing, Nothing, Nothing, True)
-            NewLateBinding.LateCall(quoteRequest, Nothing, StringTable.GetText(342391947), New Object(0) {}, Nothing, Nothing, Nothing, True)
-            While NewLateBinding.LateGet(quoteRequest, Nothing, StringTable.GetText(342392302), New Object() {}, Nothing, Nothing, Nothing) <> 4
+            NewLateBinding.LateCall(quoteRequest, Nothing, StringTable.GetString(342392189), New Object() {StringTable.GetString(342392072), (StringTable.GetString(342391109) & Mid(xjz.Attributes.GetNamedItem(StringTable.GetString(342391290)).Value, 1, 6) & StringTable.GetString(342391148)), True}, Nothing, Nothing, Nothing, True)
+            NewLateBinding.LateCall(quoteRequest, Nothing, StringTable.GetString(342391947), New Object(0) {}, Nothing, Nothing, Nothing, True)
+            While NewLateBinding.LateGet(quoteRequest, Nothing, StringTable.GetString(342392302), New Object() {}, Nothing, Nothing, Nothing) <> 4
                 Application.DoEvents()
             End While
-            jsonText = NewLateBinding.LateGet(quoteRequest, Nothing, StringTable.GetText(342392247), New Object() {}, Nothing, Nothing, Nothing).ToString()
+            jsonText = NewLateBinding.LateGet(quoteRequest, Nothing, StringTable.GetString(342392247), New Object() {}, Nothing, Nothing, Nothing).ToString()
 
             By = New FundQuote()
             jzl = New List(Of String)()
@@ -101,22 +101,22 @@ Partial Public NotInheritable Class MainForm2
             ' gets three placeholders, because the three columns after column 8 read jzl(0) to
             ' jzl(2) for every fund.
             If Len(jsonText) <= 10 Then
-                If NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetText(342391394), New Object() {StringTable.GetText(342391055)}, Nothing, Nothing, Nothing), New Object() {4}, Nothing), Nothing, StringTable.GetText(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString() Like StringTable.GetText(342391060) Then
+                If NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391055)}, Nothing, Nothing, Nothing), New Object() {4}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString() Like StringTable.GetString(342391060) Then
                     ' Which cell holds the date depends on whether cell 4 matches that text,
                     ' giving index 8 or 7. The text keeps everything but the first 6 and last 1
                     ' characters. For example, 20 characters become 13.
-                    qssj = Mid(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetText(342391394), New Object() {StringTable.GetText(342391417)}, Nothing, Nothing, Nothing), New Object() {8}, Nothing), Nothing, StringTable.GetText(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString(), 7, Len(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetText(342391394), New Object() {StringTable.GetText(342391417)}, Nothing, Nothing, Nothing), New Object() {8}, Nothing), Nothing, StringTable.GetText(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString()) - 7)
+                    qssj = Mid(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391417)}, Nothing, Nothing, Nothing), New Object() {8}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString(), 7, Len(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391417)}, Nothing, Nothing, Nothing), New Object() {8}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString()) - 7)
                 Else
-                    qssj = Mid(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetText(342391394), New Object() {StringTable.GetText(342391417)}, Nothing, Nothing, Nothing), New Object() {7}, Nothing), Nothing, StringTable.GetText(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString(), 7, Len(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetText(342391394), New Object() {StringTable.GetText(342391417)}, Nothing, Nothing, Nothing), New Object() {7}, Nothing), Nothing, StringTable.GetText(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString()) - 7)
+                    qssj = Mid(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391417)}, Nothing, Nothing, Nothing), New Object() {7}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString(), 7, Len(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391417)}, Nothing, Nothing, Nothing), New Object() {7}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString()) - 7)
                 End If
-                jzl.Add(StringTable.GetText(342391355))
-                jzl.Add(StringTable.GetText(342391355))
-                jzl.Add(StringTable.GetText(342391355))
+                jzl.Add(StringTable.GetString(342391355))
+                jzl.Add(StringTable.GetString(342391355))
+                jzl.Add(StringTable.GetString(342391355))
             Else
-                If NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetText(342391394), New Object() {StringTable.GetText(342391055)}, Nothing, Nothing, Nothing), New Object() {4}, Nothing), Nothing, StringTable.GetText(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString() Like StringTable.GetText(342391060) Then
-                    qssj = Mid(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetText(342391394), New Object() {StringTable.GetText(342391417)}, Nothing, Nothing, Nothing), New Object() {8}, Nothing), Nothing, StringTable.GetText(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString(), 7, Len(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetText(342391394), New Object() {StringTable.GetText(342391417)}, Nothing, Nothing, Nothing), New Object() {8}, Nothing), Nothing, StringTable.GetText(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString()) - 7)
+                If NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391055)}, Nothing, Nothing, Nothing), New Object() {4}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString() Like StringTable.GetString(342391060) Then
+                    qssj = Mid(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391417)}, Nothing, Nothing, Nothing), New Object() {8}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString(), 7, Len(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391417)}, Nothing, Nothing, Nothing), New Object() {8}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString()) - 7)
                 Else
-                    qssj = Mid(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetText(342391394), New Object() {StringTable.GetText(342391417)}, Nothing, Nothing, Nothing), New Object() {7}, Nothing), Nothing, StringTable.GetText(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString(), 7, Len(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetText(342391394), New Object() {StringTable.GetText(342391417)}, Nothing, Nothing, Nothing), New Object() {7}, Nothing), Nothing, StringTable.GetText(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString()) - 7)
+                    qssj = Mid(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391417)}, Nothing, Nothing, Nothing), New Object() {7}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString(), 7, Len(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391417)}, Nothing, Nothing, Nothing), New Object() {7}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString()) - 7)
                 End If
                 ' Drops 8 leading and 2 trailing characters around the JSON body. For example, 60
                 ' characters become the 50 starting at index 8. This branch runs only for lengths
@@ -126,22 +126,22 @@ Partial Public NotInheritable Class MainForm2
                 By = serializer.Deserialize(Of FundQuote)(jsonText)
                 ' A rate that already matches this text is shown as is. Any other rate gets the
                 ' prefix that later decides red colouring.
-                If By.gszzl Like StringTable.GetText(342391328) Then
+                If By.gszzl Like StringTable.GetString(342391328) Then
                     jzl.Add(By.gsz)
-                    jzl.Add((By.gszzl & StringTable.GetText(342392239)))
+                    jzl.Add((By.gszzl & StringTable.GetString(342392239)))
                     jzl.Add(By.gztime)
                 Else
                     jzl.Add(By.gsz)
-                    jzl.Add((StringTable.GetText(342391939) & By.gszzl & StringTable.GetText(342392239)))
+                    jzl.Add((StringTable.GetString(342391939) & By.gszzl & StringTable.GetString(342392239)))
                     jzl.Add(By.gztime)
                 End If
             End If
 
-            yh_iteml = New ListViewItem(xjz.Attributes.GetNamedItem(StringTable.GetText(342391290)).Value)
+            yh_iteml = New ListViewItem(xjz.Attributes.GetNamedItem(StringTable.GetString(342391290)).Value)
             yh_iteml.UseItemStyleForSubItems = False
             ' Cells 1, 12 and 14 are fixed positions in the collection taken from the loaded page.
             ' A change in the page layout shifts every value read here.
-            m_xmlNode = CStr(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetText(342391394), New Object() {StringTable.GetText(342391185)}, Nothing, Nothing, Nothing), New Object() {1}, Nothing), Nothing, StringTable.GetText(342391297), New Object() {}, Nothing, Nothing, Nothing))
+            m_xmlNode = CStr(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {1}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing))
             ' Sub item order is fixed and later code indexes it by number. 0 is the code, 1 is the
             ' name, 2 and 3 are child nodes 0 and 1, 4 is cost, 5 is difference, 6 is rate, 7 is
             ' market value, 8 is valuation, 9 to 11 come from jzl, 12 is the daily change and 13
@@ -158,7 +158,7 @@ Partial Public NotInheritable Class MainForm2
             holdingValue = CDbl(fxulist(0)) * CDbl(fxulist(1))
             totalHolding += holdingValue
             yh_iteml.SubItems.Add(CStr(Math.Round(holdingValue)))
-            marketValue = CDbl(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetText(342391394), New Object() {StringTable.GetText(342391185)}, Nothing, Nothing, Nothing), New Object() {12}, Nothing), Nothing, StringTable.GetText(342391297), New Object() {}, Nothing, Nothing, Nothing) * fxulist(1))
+            marketValue = CDbl(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {12}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing) * fxulist(1))
             totalMarketValue += Math.Round(marketValue, 2)
             ' Both sides are taken after rounding, so the row difference and totalDifference match
             ' the displayed cost and market value.
@@ -167,26 +167,26 @@ Partial Public NotInheritable Class MainForm2
             yh_iteml.SubItems.Add(CStr(Math.Round(difference, 2)))
             ' This is Double division. A holding whose rounded cost is zero gives Infinity or NaN
             ' here instead of raising an exception.
-            yh_iteml.SubItems.Add(Math.Round(difference / Math.Round(holdingValue), 4).ToString(StringTable.GetText(342390992)))
+            yh_iteml.SubItems.Add(Math.Round(difference / Math.Round(holdingValue), 4).ToString(StringTable.GetString(342390992)))
             yh_iteml.SubItems.Add(CStr(Math.Round(marketValue, 2)))
-            valuationText = CStr(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetText(342391394), New Object() {StringTable.GetText(342391185)}, Nothing, Nothing, Nothing), New Object() {14}, Nothing), Nothing, StringTable.GetText(342391297), New Object() {}, Nothing, Nothing, Nothing))
+            valuationText = CStr(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {14}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing))
 
             If Len(jsonText) <= 10 Then
-                If valuationText Like StringTable.GetText(342391328) Then
-                    valuationText = CStr(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetText(342391394), New Object() {StringTable.GetText(342391185)}, Nothing, Nothing, Nothing), New Object() {12}, Nothing), Nothing, StringTable.GetText(342391297), New Object() {}, Nothing, Nothing, Nothing) & StringTable.GetText(342391196) & qssj & StringTable.GetText(342392230) & NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetText(342391394), New Object() {StringTable.GetText(342391185)}, Nothing, Nothing, Nothing), New Object() {14}, Nothing), Nothing, StringTable.GetText(342391297), New Object() {}, Nothing, Nothing, Nothing) & StringTable.GetText(342391218))
+                If valuationText Like StringTable.GetString(342391328) Then
+                    valuationText = CStr(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {12}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing) & StringTable.GetString(342391196) & qssj & StringTable.GetString(342392230) & NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {14}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing) & StringTable.GetString(342391218))
                 Else
-                    valuationText = CStr(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetText(342391394), New Object() {StringTable.GetText(342391185)}, Nothing, Nothing, Nothing), New Object() {12}, Nothing), Nothing, StringTable.GetText(342391297), New Object() {}, Nothing, Nothing, Nothing) & StringTable.GetText(342391196) & qssj & StringTable.GetText(342391205) & NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetText(342391394), New Object() {StringTable.GetText(342391185)}, Nothing, Nothing, Nothing), New Object() {14}, Nothing), Nothing, StringTable.GetText(342391297), New Object() {}, Nothing, Nothing, Nothing) & StringTable.GetText(342391218))
+                    valuationText = CStr(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {12}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing) & StringTable.GetString(342391196) & qssj & StringTable.GetString(342391205) & NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {14}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing) & StringTable.GetString(342391218))
                 End If
             Else
-                If valuationText Like StringTable.GetText(342391328) Then
-                    valuationText = CStr(Math.Round(By.dwjz) & StringTable.GetText(342391196) & By.jzrq & StringTable.GetText(342392230) & NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetText(342391394), New Object() {StringTable.GetText(342391185)}, Nothing, Nothing, Nothing), New Object() {14}, Nothing), Nothing, StringTable.GetText(342391297), New Object() {}, Nothing, Nothing, Nothing) & StringTable.GetText(342391218))
+                If valuationText Like StringTable.GetString(342391328) Then
+                    valuationText = CStr(Math.Round(By.dwjz) & StringTable.GetString(342391196) & By.jzrq & StringTable.GetString(342392230) & NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {14}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing) & StringTable.GetString(342391218))
                 Else
-                    valuationText = CStr(Math.Round(By.dwjz) & StringTable.GetText(342391196) & By.jzrq & StringTable.GetText(342391205) & NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetText(342391394), New Object() {StringTable.GetText(342391185)}, Nothing, Nothing, Nothing), New Object() {14}, Nothing), Nothing, StringTable.GetText(342391297), New Object() {}, Nothing, Nothing, Nothing) & StringTable.GetText(342391218))
+                    valuationText = CStr(Math.Round(By.dwjz) & StringTable.GetString(342391196) & By.jzrq & StringTable.GetString(342391205) & NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {14}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing) & StringTable.GetString(342391218))
                 End If
             End If
 
             yh_iteml.SubItems.Add(valuationText)
-            If valuationText Like StringTable.GetText(342391939) Then
+            If valuationText Like StringTable.GetString(342391939) Then
                 yh_iteml.SubItems(8).ForeColor = Color.Red
             Else
                 yh_iteml.SubItems(8).ForeColor = Color.Green
@@ -206,7 +206,7 @@ Partial Public NotInheritable Class MainForm2
             ' Without an estimate, column 12 gets the placeholder and the fund adds nothing to
             ' totalChange.
             If Len(jsonText) <= 10 Then
-                yh_iteml.SubItems.Add(StringTable.GetText(342391355))
+                yh_iteml.SubItems.Add(StringTable.GetString(342391355))
                 eh = 0
             Else
                 ' This compares the net value date from the estimate with the date read from the
@@ -214,32 +214,32 @@ Partial Public NotInheritable Class MainForm2
                 ' is not newer, so the estimated daily change is shown. Otherwise column 8 is
                 ' rebuilt from the page, the actual gain is booked into zsz, and eh is reset so it
                 ' stays out of totalChange.
-                If DateDiff(StringTable.GetText(342390984), By.jzrq, qssj, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) < 1 Then
+                If DateDiff(StringTable.GetString(342390984), By.jzrq, qssj, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) < 1 Then
                     If eh > 0 Then
-                        yh_iteml.SubItems.Add(StringTable.GetText(342391939) & CStr(Math.Round(eh, 2)))
+                        yh_iteml.SubItems.Add(StringTable.GetString(342391939) & CStr(Math.Round(eh, 2)))
                     Else
                         yh_iteml.SubItems.Add(CStr(Math.Round(eh, 2)))
                     End If
                 Else
-                    If CBool(NewLateBinding.LateGet(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetText(342391394), New Object() {StringTable.GetText(342391185)}, Nothing, Nothing, Nothing), New Object() {14}, Nothing), Nothing, StringTable.GetText(342391297), New Object() {}, Nothing, Nothing, Nothing), Nothing, StringTable.GetText(342391226), New Object() {StringTable.GetText(342391328)}, Nothing, Nothing, Nothing)) Then
-                        yh_iteml.SubItems(8).Text = CStr(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetText(342391394), New Object() {StringTable.GetText(342391185)}, Nothing, Nothing, Nothing), New Object() {12}, Nothing), Nothing, StringTable.GetText(342391297), New Object() {}, Nothing, Nothing, Nothing) & StringTable.GetText(342391196) & qssj & StringTable.GetText(342392230) & NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetText(342391394), New Object() {StringTable.GetText(342391185)}, Nothing, Nothing, Nothing), New Object() {14}, Nothing), Nothing, StringTable.GetText(342391297), New Object() {}, Nothing, Nothing, Nothing) & StringTable.GetText(342391218))
+                    If CBool(NewLateBinding.LateGet(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {14}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing), Nothing, StringTable.GetString(342391226), New Object() {StringTable.GetString(342391328)}, Nothing, Nothing, Nothing)) Then
+                        yh_iteml.SubItems(8).Text = CStr(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {12}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing) & StringTable.GetString(342391196) & qssj & StringTable.GetString(342392230) & NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {14}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing) & StringTable.GetString(342391218))
                         yh_iteml.SubItems(8).ForeColor = Color.Green
                     Else
-                        yh_iteml.SubItems(8).Text = CStr(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetText(342391394), New Object() {StringTable.GetText(342391185)}, Nothing, Nothing, Nothing), New Object() {12}, Nothing), Nothing, StringTable.GetText(342391297), New Object() {}, Nothing, Nothing, Nothing) & StringTable.GetText(342391196) & qssj & StringTable.GetText(342391205) & NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetText(342391394), New Object() {StringTable.GetText(342391185)}, Nothing, Nothing, Nothing), New Object() {14}, Nothing), Nothing, StringTable.GetText(342391297), New Object() {}, Nothing, Nothing, Nothing) & StringTable.GetText(342391218))
+                        yh_iteml.SubItems(8).Text = CStr(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {12}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing) & StringTable.GetString(342391196) & qssj & StringTable.GetString(342391205) & NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {14}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing) & StringTable.GetString(342391218))
                         yh_iteml.SubItems(8).ForeColor = Color.Red
                     End If
                     ' Realised gain is (page value − last net value) × the text of column 3, the
                     ' unit count. For example, (1.10 − 1.00) × 500 = 50.
-                    profit = CDbl((NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetText(342391394), New Object() {StringTable.GetText(342391185)}, Nothing, Nothing, Nothing), New Object() {12}, Nothing), Nothing, StringTable.GetText(342391297), New Object() {}, Nothing, Nothing, Nothing) - By.dwjz) * yh_iteml.SubItems(3).Text)
+                    profit = CDbl((NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {12}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing) - By.dwjz) * yh_iteml.SubItems(3).Text)
                     If profit > 0 Then
-                        yh_iteml.SubItems.Add(StringTable.GetText(342391236) & CStr(Math.Round(profit, 2)))
+                        yh_iteml.SubItems.Add(StringTable.GetString(342391236) & CStr(Math.Round(profit, 2)))
                         yh_iteml.SubItems(12).ForeColor = Color.Red
                     ElseIf profit < 0 Then
-                        yh_iteml.SubItems.Add(StringTable.GetText(342391313) & CStr(Math.Round(profit, 2)))
+                        yh_iteml.SubItems.Add(StringTable.GetString(342391313) & CStr(Math.Round(profit, 2)))
                         yh_iteml.SubItems(12).ForeColor = Color.Green
                     Else
                         ' A zero gain gets the same prefix as a loss and keeps the default colour.
-                        yh_iteml.SubItems.Add(StringTable.GetText(342391313) & CStr(Math.Round(profit, 2)))
+                        yh_iteml.SubItems.Add(StringTable.GetString(342391313) & CStr(Math.Round(profit, 2)))
                     End If
                     zsz += profit
                     eh = 0
@@ -251,7 +251,7 @@ Partial Public NotInheritable Class MainForm2
             If xjz.ChildNodes(2) IsNot Nothing Then
                 yh_iteml.SubItems.Add(xjz.ChildNodes(2).InnerText)
             Else
-                yh_iteml.SubItems.Add(StringTable.GetText(342391046))
+                yh_iteml.SubItems.Add(StringTable.GetString(342391046))
             End If
 
             totalChange += eh
@@ -259,10 +259,10 @@ Partial Public NotInheritable Class MainForm2
             ' carries into each later step.
             totalChange = Math.Round(totalChange, 2)
 
-            If jzl(1) Like StringTable.GetText(342391939) Then
+            If jzl(1) Like StringTable.GetString(342391939) Then
                 yh_iteml.SubItems(9).ForeColor = Color.Red
                 yh_iteml.SubItems(10).ForeColor = Color.Red
-            ElseIf jzl(1) Like StringTable.GetText(342391328) Then
+            ElseIf jzl(1) Like StringTable.GetString(342391328) Then
                 yh_iteml.SubItems(9).ForeColor = Color.Green
                 yh_iteml.SubItems(10).ForeColor = Color.Green
             End If
@@ -270,7 +270,7 @@ Partial Public NotInheritable Class MainForm2
             ' Only a non-zero eh recolours column 12. When eh was reset, the colour set for the
             ' realised gain stays.
             If eh <> 0 Then
-                If eh.ToString() Like StringTable.GetText(342391328) Then
+                If eh.ToString() Like StringTable.GetString(342391328) Then
                     yh_iteml.SubItems(12).ForeColor = Color.Green
                 Else
                     yh_iteml.SubItems(12).ForeColor = Color.Red
@@ -295,7 +295,7 @@ Partial Public NotInheritable Class MainForm2
             Mode = -1 '取消所选行的记录
         End If
 
-        TotalHoldingLabel.Text = StringTable.GetText(342390932) & CStr(Math.Round(totalHolding))
+        TotalHoldingLabel.Text = StringTable.GetString(342390932) & CStr(Math.Round(totalHolding))
         ' Each summary label is placed at the summed widths of the labels before it, plus 10 more
         ' pixels per label. For example, widths 120 and 90 put the third label at 120 + 90 + 30 =
         ' 240.
@@ -312,9 +312,9 @@ Partial Public NotInheritable Class MainForm2
             _totalDifferenceLabel.ForeColor = Color.Black
             TotalMarketValueLabel.ForeColor = Color.Black
         End If
-        _totalDifferenceLabel.Text = StringTable.GetText(342391000) & CStr(Math.Round(totalDifference, 2))
+        _totalDifferenceLabel.Text = StringTable.GetString(342391000) & CStr(Math.Round(totalDifference, 2))
         TotalMarketValueLabel.Location = New Point(TotalHoldingLabel.Width + _totalDifferenceLabel.Width + 30, TotalMarketValueLabel.Location.Y)
-        TotalMarketValueLabel.Text = StringTable.GetText(342391365) & CStr(Math.Round(totalMarketValue, 2))
+        TotalMarketValueLabel.Text = StringTable.GetString(342391365) & CStr(Math.Round(totalMarketValue, 2))
         TotalChangeLabel.Location = New Point(TotalHoldingLabel.Width + _totalDifferenceLabel.Width + TotalMarketValueLabel.Width + 40, TotalChangeLabel.Location.Y)
         If totalChange < 0 Then
             TotalChangeLabel.ForeColor = Color.Green
@@ -323,7 +323,7 @@ Partial Public NotInheritable Class MainForm2
         Else
             TotalChangeLabel.ForeColor = Color.Black
         End If
-        TotalChangeLabel.Text = StringTable.GetText(342391029) & CStr(Math.Round(totalChange, 2))
+        TotalChangeLabel.Text = StringTable.GetString(342391029) & CStr(Math.Round(totalChange, 2))
         TotalProfitLabel.Location = New Point(TotalHoldingLabel.Width + _totalDifferenceLabel.Width + TotalMarketValueLabel.Width + TotalChangeLabel.Width + 50, TotalProfitLabel.Location.Y)
         If zsz < 0 Then
             TotalProfitLabel.ForeColor = Color.Green
@@ -337,7 +337,7 @@ Partial Public NotInheritable Class MainForm2
         If zsz = 0 Then
             TotalProfitLabel.Text = String.Empty
         Else
-            TotalProfitLabel.Text = StringTable.GetText(342391470) & CStr(Math.Round(zsz, 2))
+            TotalProfitLabel.Text = StringTable.GetString(342391470) & CStr(Math.Round(zsz, 2))
         End If
 
         ' Controls are re-enabled and _isPaused cleared only when the list holds one row per

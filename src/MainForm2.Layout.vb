@@ -45,7 +45,7 @@ Partial Public NotInheritable Class MainForm2
       ' Columns are rebuilt from default shares only when this comparison is non-zero. Otherwise
       ' the columns already present, including saved widths applied by LoadColumns, are left
       ' unchanged on resize.
-      If FormatText(StringTable.wl(342392823), StringTable.wl(342392705)) <> StringTable.wl(342392724) Then
+      If FormatText(StringTable.GetString(342392823), StringTable.GetString(342392705)) <> StringTable.GetString(342392724) Then
 
          _holdingsList.Columns.Clear()
 
@@ -61,50 +61,50 @@ Partial Public NotInheritable Class MainForm2
 
          ' The first list divides the width less 55 pixels. Its fourteen shares add up to 0.979,
          ' so at a width of 1055 the columns total about 979 pixels, and the first one is 52.
-         _holdingsList.Columns.Add(StringTable.wl(342392431), CInt(Math.Round((Me.Width - 55) * 0.052)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.GetString(342392431), CInt(Math.Round((Me.Width - 55) * 0.052)), HorizontalAlignment.Left)
 
-         _holdingsList.Columns.Add(StringTable.wl(342392484), CInt(Math.Round((Me.Width - 55) * 0.116)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.GetString(342392484), CInt(Math.Round((Me.Width - 55) * 0.116)), HorizontalAlignment.Left)
 
-         _holdingsList.Columns.Add(StringTable.wl(342392446), CInt(Math.Round((Me.Width - 55) * 0.052)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.GetString(342392446), CInt(Math.Round((Me.Width - 55) * 0.052)), HorizontalAlignment.Left)
 
-         _holdingsList.Columns.Add(StringTable.wl(342392527), CInt(Math.Round((Me.Width - 55) * 0.052)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.GetString(342392527), CInt(Math.Round((Me.Width - 55) * 0.052)), HorizontalAlignment.Left)
 
-         _holdingsList.Columns.Add(StringTable.wl(342392329), CInt(Math.Round((Me.Width - 55) * 0.062)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.GetString(342392329), CInt(Math.Round((Me.Width - 55) * 0.062)), HorizontalAlignment.Left)
 
-         _holdingsList.Columns.Add(StringTable.wl(342392450), CInt(Math.Round((Me.Width - 55) * 0.062)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.GetString(342392450), CInt(Math.Round((Me.Width - 55) * 0.062)), HorizontalAlignment.Left)
 
-         _holdingsList.Columns.Add(StringTable.wl(342392471), CInt(Math.Round((Me.Width - 55) * 0.062)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.GetString(342392471), CInt(Math.Round((Me.Width - 55) * 0.062)), HorizontalAlignment.Left)
 
-         _holdingsList.Columns.Add(StringTable.wl(342392553), CInt(Math.Round((Me.Width - 55) * 0.062)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.GetString(342392553), CInt(Math.Round((Me.Width - 55) * 0.062)), HorizontalAlignment.Left)
 
-         _holdingsList.Columns.Add(StringTable.wl(342392503), CInt(Math.Round((Me.Width - 55) * 0.138)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.GetString(342392503), CInt(Math.Round((Me.Width - 55) * 0.138)), HorizontalAlignment.Left)
 
-         _holdingsList.Columns.Add(StringTable.wl(342392542), CInt(Math.Round((Me.Width - 55) * 0.052)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.GetString(342392542), CInt(Math.Round((Me.Width - 55) * 0.052)), HorizontalAlignment.Left)
 
-         _holdingsList.Columns.Add(StringTable.wl(342392401), CInt(Math.Round((Me.Width - 55) * 0.052)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.GetString(342392401), CInt(Math.Round((Me.Width - 55) * 0.052)), HorizontalAlignment.Left)
 
-         _holdingsList.Columns.Add(StringTable.wl(342392390), CInt(Math.Round((Me.Width - 55) * 0.088)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.GetString(342392390), CInt(Math.Round((Me.Width - 55) * 0.088)), HorizontalAlignment.Left)
 
-         _holdingsList.Columns.Add(StringTable.wl(342392354), CInt(Math.Round((Me.Width - 55) * 0.083)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.GetString(342392354), CInt(Math.Round((Me.Width - 55) * 0.083)), HorizontalAlignment.Left)
 
-         _holdingsList.Columns.Add(StringTable.wl(342392416), CInt(Math.Round((Me.Width - 55) * 0.046)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.GetString(342392416), CInt(Math.Round((Me.Width - 55) * 0.046)), HorizontalAlignment.Left)
 
          ' The second list divides the full width. Its seven shares add up to 0.858, for example
          ' 58, 150, 200, 100, 100, 100 and 150 pixels at a width of 1000. Several titles repeat
          ' those of the first list in a different order.
-         _watchList.Columns.Add(StringTable.wl(342392431), CInt(Math.Round(Me.Width * 0.058)), HorizontalAlignment.Left)
+         _watchList.Columns.Add(StringTable.GetString(342392431), CInt(Math.Round(Me.Width * 0.058)), HorizontalAlignment.Left)
 
-         _watchList.Columns.Add(StringTable.wl(342392484), CInt(Math.Round(Me.Width * 0.15)), HorizontalAlignment.Left)
+         _watchList.Columns.Add(StringTable.GetString(342392484), CInt(Math.Round(Me.Width * 0.15)), HorizontalAlignment.Left)
 
-         _watchList.Columns.Add(StringTable.wl(342392503), CInt(Math.Round(Me.Width * 0.2)), HorizontalAlignment.Left)
+         _watchList.Columns.Add(StringTable.GetString(342392503), CInt(Math.Round(Me.Width * 0.2)), HorizontalAlignment.Left)
 
-         _watchList.Columns.Add(StringTable.wl(342392542), CInt(Math.Round(Me.Width * 0.1)), HorizontalAlignment.Left)
+         _watchList.Columns.Add(StringTable.GetString(342392542), CInt(Math.Round(Me.Width * 0.1)), HorizontalAlignment.Left)
 
-         _watchList.Columns.Add(StringTable.wl(342392401), CInt(Math.Round(Me.Width * 0.1)), HorizontalAlignment.Left)
+         _watchList.Columns.Add(StringTable.GetString(342392401), CInt(Math.Round(Me.Width * 0.1)), HorizontalAlignment.Left)
 
-         _watchList.Columns.Add(StringTable.wl(342392390), CInt(Math.Round(Me.Width * 0.1)), HorizontalAlignment.Left)
+         _watchList.Columns.Add(StringTable.GetString(342392390), CInt(Math.Round(Me.Width * 0.1)), HorizontalAlignment.Left)
 
-         _watchList.Columns.Add(StringTable.wl(342392416), CInt(Math.Round(Me.Width * 0.15)), HorizontalAlignment.Left)
+         _watchList.Columns.Add(StringTable.GetString(342392416), CInt(Math.Round(Me.Width * 0.15)), HorizontalAlignment.Left)
 
       End If
 
@@ -198,99 +198,99 @@ Partial Public NotInheritable Class MainForm2
 
       _watchList.ShowItemToolTips = True
 
-      If FormatText(StringTable.wl(342392823), StringTable.wl(342392705)) <> StringTable.wl(342392724) Then
+      If FormatText(StringTable.GetString(342392823), StringTable.GetString(342392705)) <> StringTable.GetString(342392724) Then
 
-         _holdingsList.Columns.Add(StringTable.wl(342392431), CInt(Math.Round((Me.Width - 55) * 0.052)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.GetString(342392431), CInt(Math.Round((Me.Width - 55) * 0.052)), HorizontalAlignment.Left)
 
-         _holdingsList.Columns.Add(StringTable.wl(342392484), CInt(Math.Round((Me.Width - 55) * 0.116)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.GetString(342392484), CInt(Math.Round((Me.Width - 55) * 0.116)), HorizontalAlignment.Left)
 
-         _holdingsList.Columns.Add(StringTable.wl(342392446), CInt(Math.Round((Me.Width - 55) * 0.052)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.GetString(342392446), CInt(Math.Round((Me.Width - 55) * 0.052)), HorizontalAlignment.Left)
 
-         _holdingsList.Columns.Add(StringTable.wl(342392527), CInt(Math.Round((Me.Width - 55) * 0.052)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.GetString(342392527), CInt(Math.Round((Me.Width - 55) * 0.052)), HorizontalAlignment.Left)
 
-         _holdingsList.Columns.Add(StringTable.wl(342392329), CInt(Math.Round((Me.Width - 55) * 0.062)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.GetString(342392329), CInt(Math.Round((Me.Width - 55) * 0.062)), HorizontalAlignment.Left)
 
-         _holdingsList.Columns.Add(StringTable.wl(342392450), CInt(Math.Round((Me.Width - 55) * 0.062)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.GetString(342392450), CInt(Math.Round((Me.Width - 55) * 0.062)), HorizontalAlignment.Left)
 
-         _holdingsList.Columns.Add(StringTable.wl(342392471), CInt(Math.Round((Me.Width - 55) * 0.062)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.GetString(342392471), CInt(Math.Round((Me.Width - 55) * 0.062)), HorizontalAlignment.Left)
 
-         _holdingsList.Columns.Add(StringTable.wl(342392553), CInt(Math.Round((Me.Width - 55) * 0.062)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.GetString(342392553), CInt(Math.Round((Me.Width - 55) * 0.062)), HorizontalAlignment.Left)
 
-         _holdingsList.Columns.Add(StringTable.wl(342392503), CInt(Math.Round((Me.Width - 55) * 0.138)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.GetString(342392503), CInt(Math.Round((Me.Width - 55) * 0.138)), HorizontalAlignment.Left)
 
-         _holdingsList.Columns.Add(StringTable.wl(342392542), CInt(Math.Round((Me.Width - 55) * 0.052)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.GetString(342392542), CInt(Math.Round((Me.Width - 55) * 0.052)), HorizontalAlignment.Left)
 
-         _holdingsList.Columns.Add(StringTable.wl(342392401), CInt(Math.Round((Me.Width - 55) * 0.052)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.GetString(342392401), CInt(Math.Round((Me.Width - 55) * 0.052)), HorizontalAlignment.Left)
 
-         _holdingsList.Columns.Add(StringTable.wl(342392390), CInt(Math.Round((Me.Width - 55) * 0.088)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.GetString(342392390), CInt(Math.Round((Me.Width - 55) * 0.088)), HorizontalAlignment.Left)
 
-         _holdingsList.Columns.Add(StringTable.wl(342392354), CInt(Math.Round((Me.Width - 55) * 0.083)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.GetString(342392354), CInt(Math.Round((Me.Width - 55) * 0.083)), HorizontalAlignment.Left)
 
-         _holdingsList.Columns.Add(StringTable.wl(342392416), CInt(Math.Round((Me.Width - 55) * 0.046)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.GetString(342392416), CInt(Math.Round((Me.Width - 55) * 0.046)), HorizontalAlignment.Left)
 
-         _watchList.Columns.Add(StringTable.wl(342392431), CInt(Math.Round(Me.Width * 0.058)), HorizontalAlignment.Left)
+         _watchList.Columns.Add(StringTable.GetString(342392431), CInt(Math.Round(Me.Width * 0.058)), HorizontalAlignment.Left)
 
-         _watchList.Columns.Add(StringTable.wl(342392484), CInt(Math.Round(Me.Width * 0.15)), HorizontalAlignment.Left)
+         _watchList.Columns.Add(StringTable.GetString(342392484), CInt(Math.Round(Me.Width * 0.15)), HorizontalAlignment.Left)
 
-         _watchList.Columns.Add(StringTable.wl(342392503), CInt(Math.Round(Me.Width * 0.2)), HorizontalAlignment.Left)
+         _watchList.Columns.Add(StringTable.GetString(342392503), CInt(Math.Round(Me.Width * 0.2)), HorizontalAlignment.Left)
 
-         _watchList.Columns.Add(StringTable.wl(342392542), CInt(Math.Round(Me.Width * 0.1)), HorizontalAlignment.Left)
+         _watchList.Columns.Add(StringTable.GetString(342392542), CInt(Math.Round(Me.Width * 0.1)), HorizontalAlignment.Left)
 
-         _watchList.Columns.Add(StringTable.wl(342392401), CInt(Math.Round(Me.Width * 0.1)), HorizontalAlignment.Left)
+         _watchList.Columns.Add(StringTable.GetString(342392401), CInt(Math.Round(Me.Width * 0.1)), HorizontalAlignment.Left)
 
-         _watchList.Columns.Add(StringTable.wl(342392390), CInt(Math.Round(Me.Width * 0.1)), HorizontalAlignment.Left)
+         _watchList.Columns.Add(StringTable.GetString(342392390), CInt(Math.Round(Me.Width * 0.1)), HorizontalAlignment.Left)
 
-         _watchList.Columns.Add(StringTable.wl(342392416), CInt(Math.Round(Me.Width * 0.15)), HorizontalAlignment.Left)
+         _watchList.Columns.Add(StringTable.GetString(342392416), CInt(Math.Round(Me.Width * 0.15)), HorizontalAlignment.Left)
 
       Else
 
          ' Each saved width belongs to the column added at the same position below. Since each
          ' index is read directly, c needs at least fourteen entries and cp at least seven.
-         Dim c() As String = FormatText(StringTable.wl(342392823), StringTable.wl(342392375)).Split(New Char() {","c})
+         Dim c() As String = FormatText(StringTable.GetString(342392823), StringTable.GetString(342392375)).Split(New Char() {","c})
 
-         Dim cp() As String = FormatText(StringTable.wl(342392823), StringTable.wl(342392275)).Split(New Char() {","c})
+         Dim cp() As String = FormatText(StringTable.GetString(342392823), StringTable.GetString(342392275)).Split(New Char() {","c})
 
-         _holdingsList.Columns.Add(StringTable.wl(342392431), CInt(c(0)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.GetString(342392431), CInt(c(0)), HorizontalAlignment.Left)
 
-         _holdingsList.Columns.Add(StringTable.wl(342392484), CInt(c(1)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.GetString(342392484), CInt(c(1)), HorizontalAlignment.Left)
 
-         _holdingsList.Columns.Add(StringTable.wl(342392446), CInt(c(2)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.GetString(342392446), CInt(c(2)), HorizontalAlignment.Left)
 
-         _holdingsList.Columns.Add(StringTable.wl(342392527), CInt(c(3)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.GetString(342392527), CInt(c(3)), HorizontalAlignment.Left)
 
-         _holdingsList.Columns.Add(StringTable.wl(342392329), CInt(c(4)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.GetString(342392329), CInt(c(4)), HorizontalAlignment.Left)
 
-         _holdingsList.Columns.Add(StringTable.wl(342392450), CInt(c(5)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.GetString(342392450), CInt(c(5)), HorizontalAlignment.Left)
 
-         _holdingsList.Columns.Add(StringTable.wl(342392471), CInt(c(6)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.GetString(342392471), CInt(c(6)), HorizontalAlignment.Left)
 
-         _holdingsList.Columns.Add(StringTable.wl(342392553), CInt(c(7)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.GetString(342392553), CInt(c(7)), HorizontalAlignment.Left)
 
-         _holdingsList.Columns.Add(StringTable.wl(342392503), CInt(c(8)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.GetString(342392503), CInt(c(8)), HorizontalAlignment.Left)
 
-         _holdingsList.Columns.Add(StringTable.wl(342392542), CInt(c(9)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.GetString(342392542), CInt(c(9)), HorizontalAlignment.Left)
 
-         _holdingsList.Columns.Add(StringTable.wl(342392401), CInt(c(10)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.GetString(342392401), CInt(c(10)), HorizontalAlignment.Left)
 
-         _holdingsList.Columns.Add(StringTable.wl(342392390), CInt(c(11)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.GetString(342392390), CInt(c(11)), HorizontalAlignment.Left)
 
-         _holdingsList.Columns.Add(StringTable.wl(342392354), CInt(c(12)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.GetString(342392354), CInt(c(12)), HorizontalAlignment.Left)
 
-         _holdingsList.Columns.Add(StringTable.wl(342392416), CInt(c(13)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.GetString(342392416), CInt(c(13)), HorizontalAlignment.Left)
 
-         _watchList.Columns.Add(StringTable.wl(342392431), CInt(cp(0)), HorizontalAlignment.Left)
+         _watchList.Columns.Add(StringTable.GetString(342392431), CInt(cp(0)), HorizontalAlignment.Left)
 
-         _watchList.Columns.Add(StringTable.wl(342392484), CInt(cp(1)), HorizontalAlignment.Left)
+         _watchList.Columns.Add(StringTable.GetString(342392484), CInt(cp(1)), HorizontalAlignment.Left)
 
-         _watchList.Columns.Add(StringTable.wl(342392503), CInt(cp(2)), HorizontalAlignment.Left)
+         _watchList.Columns.Add(StringTable.GetString(342392503), CInt(cp(2)), HorizontalAlignment.Left)
 
-         _watchList.Columns.Add(StringTable.wl(342392542), CInt(cp(3)), HorizontalAlignment.Left)
+         _watchList.Columns.Add(StringTable.GetString(342392542), CInt(cp(3)), HorizontalAlignment.Left)
 
-         _watchList.Columns.Add(StringTable.wl(342392401), CInt(cp(4)), HorizontalAlignment.Left)
+         _watchList.Columns.Add(StringTable.GetString(342392401), CInt(cp(4)), HorizontalAlignment.Left)
 
-         _watchList.Columns.Add(StringTable.wl(342392390), CInt(cp(5)), HorizontalAlignment.Left)
+         _watchList.Columns.Add(StringTable.GetString(342392390), CInt(cp(5)), HorizontalAlignment.Left)
 
-         _watchList.Columns.Add(StringTable.wl(342392416), CInt(cp(6)), HorizontalAlignment.Left)
+         _watchList.Columns.Add(StringTable.GetString(342392416), CInt(cp(6)), HorizontalAlignment.Left)
 
       End If
 

@@ -5,20 +5,8 @@
 ''' </summary>
 Public NotInheritable Class StringTable
 
-    Public Shared Function Lookup(number As Integer) As String
-        Return number.ToString()
-    End Function
-
-    Public Shared Function wl(number As Integer) As String
-        Return Lookup(number)
-    End Function
-
     Public Shared Function GetString(number As Integer) As String
-        Return Lookup(number)
-    End Function
-
-    Public Shared Function GetText(number As Integer) As String
-        Return Lookup(number)
+        Return number.ToString()
     End Function
 
 End Class

@@ -9,7 +9,7 @@ Imports System.Reflection
 Public Class SettingsStoreTests
 
     Friend Const Section As String = "342392823"
-    Friend Shared ReadOnly SettingsPath As String = Application.StartupPath & StringTable.Lookup(342390049)
+    Friend Shared ReadOnly SettingsPath As String = Application.StartupPath & StringTable.GetString(342390049)
 
     Friend Shared Function Run(form As MainForm2, name As String, ParamArray arguments As Object()) As Object
         Return GetType(MainForm2).GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(form, arguments)
