@@ -16,15 +16,15 @@ Public NotInheritable Class DigitEntryForm
     ''' </summary>
     Private Sub ChangeFontSize() Handles ClearButton.Click
         If MainForm2._scaleFactor <= 1 Then
-            Me.Font = New Font("Segoe UI", CSng(MainForm2.RefreshInterval))
+            Me.Font = New Font("Segoe UI", CSng(MainForm2.BaseFontSize))
             FirstInput.Font = New Font("Segoe UI", Me.Font.Size)
             SecondInput.Font = New Font("Segoe UI", Me.Font.Size)
             ThirdInput.Font = New Font("Segoe UI", Me.Font.Size)
             ResultInput.Font = New Font("Segoe UI", Me.Font.Size)
         Else
             ' Me.Font is set first because the inputs divide its already-scaled size: scale 1.5
-            ' and interval 12 give 12/1.2 = 10 for the form, then 10/1.1 ≈ 9.1 for the inputs.
-            Me.Font = New Font("Segoe UI", CSng(MainForm2.RefreshInterval / (MainForm2._scaleFactor - 0.3)))
+            ' and base font size 12 give 12/1.2 = 10 for the form, then 10/1.1 ≈ 9.1 for the inputs.
+            Me.Font = New Font("Segoe UI", CSng(MainForm2.BaseFontSize / (MainForm2._scaleFactor - 0.3)))
             FirstInput.Font = New Font("Segoe UI", CSng(Me.Font.Size / (MainForm2._scaleFactor - 0.4)))
             SecondInput.Font = New Font("Segoe UI", CSng(Me.Font.Size / (MainForm2._scaleFactor - 0.4)))
             ThirdInput.Font = New Font("Segoe UI", CSng(Me.Font.Size / (MainForm2._scaleFactor - 0.4)))

@@ -10,14 +10,14 @@ Public NotInheritable Class MainForm
 
     Private Sub setCustomuponLoad()
         If MainForm2._scaleFactor > 1 Then
-            ' Font size is RefreshInterval divided by the scale factor less 0.3; with
-            ' RefreshInterval 10 and scale 1.5 that gives 10 / 1.2 = 8.33.
-            Me.Font = New Drawing.Font("Microsoft Sans Serif", CType((MainForm2.RefreshInterval / (MainForm2._scaleFactor - 0.3)), System.Single))
+            ' Font size is BaseFontSize divided by the scale factor less 0.3; with
+            ' BaseFontSize 10 and scale 1.5 that gives 10 / 1.2 = 8.33.
+            Me.Font = New Drawing.Font("Microsoft Sans Serif", CType((MainForm2.BaseFontSize / (MainForm2._scaleFactor - 0.3)), System.Single))
             ' Label is kept one point below its current size before scaling; a 9-point label at
             ' scale 1.5 becomes 8 / 1.2 = 6.67.
             lbl_XMLFile.Font = New Drawing.Font("Microsoft Sans Serif", CType((((lbl_XMLFile.Font.Size) - 1) / (MainForm2._scaleFactor - 0.3)), System.Single))
         Else
-            Me.Font = New Drawing.Font("Microsoft Sans Serif", CType(((MainForm2.RefreshInterval)), System.Single))
+            Me.Font = New Drawing.Font("Microsoft Sans Serif", CType(((MainForm2.BaseFontSize)), System.Single))
             lbl_XMLFile.Font = New Drawing.Font("Microsoft Sans Serif", ((lbl_XMLFile.Font.Size) - 1))
         End If
     End Sub
@@ -140,7 +140,7 @@ Public NotInheritable Class MainForm
 
                                     ' Saved after each addition, so rows added before a later
                                     ' error stay on disk.
-                                    MainForm2.Document.Save(MainForm2.Config.XmlPath)
+                                    MainForm2.Document.Save(MainForm2.Config.WatchListPath)
                                 End If
                             Else
                                 MsgBox("The CurrentDay is " & lst_scheNum & ". Schedule " & lstWorksheetName(0) & " could not be found." + vbNewLine + vbNewLine +

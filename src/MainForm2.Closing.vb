@@ -10,14 +10,14 @@ Partial Public NotInheritable Class MainForm2
         Dim columnWidths As String
         Dim itemWidths As String
 
-        If FormatText(StringTable.GetString(342392823), StringTable.GetString(342392694)) = StringTable.GetString(342392724) Then
-            ResolveValue(StringTable.GetString(342392823), StringTable.GetString(342392679), (CStr(Me.Location.X) & StringTable.GetString(342392181) & CStr(Me.Location.Y)))
-            ResolveValue(StringTable.GetString(342392823), StringTable.GetString(342392581), (CStr(Me.Size.Width) & StringTable.GetString(342392181) & CStr(Me.Size.Height)))
+        If ReadSetting(StringTable.GetString(342392823), StringTable.GetString(342392694)) = StringTable.GetString(342392724) Then
+            WriteSetting(StringTable.GetString(342392823), StringTable.GetString(342392679), (CStr(Me.Location.X) & StringTable.GetString(342392181) & CStr(Me.Location.Y)))
+            WriteSetting(StringTable.GetString(342392823), StringTable.GetString(342392581), (CStr(Me.Size.Width) & StringTable.GetString(342392181) & CStr(Me.Size.Height)))
         End If
 
         ' Position and size are saved before this check, so turning off only this setting still
         ' keeps them.
-        If FormatText(StringTable.GetString(342392823), StringTable.GetString(342392705)) <> StringTable.GetString(342392724) Then
+        If ReadSetting(StringTable.GetString(342392823), StringTable.GetString(342392705)) <> StringTable.GetString(342392724) Then
             Return
         End If
 
@@ -36,11 +36,11 @@ Partial Public NotInheritable Class MainForm2
         Next
         itemWidths = Mid(itemWidths, 1, Len(itemWidths) - 1)
 
-        ResolveValue(StringTable.GetString(342392823), StringTable.GetString(342392375), columnWidths)
-        ResolveValue(StringTable.GetString(342392823), StringTable.GetString(342392275), itemWidths)
+        WriteSetting(StringTable.GetString(342392823), StringTable.GetString(342392375), columnWidths)
+        WriteSetting(StringTable.GetString(342392823), StringTable.GetString(342392275), itemWidths)
     End Sub
 
-    Private Sub OnFormLoad(sender As Object, e As System.EventArgs) Handles MyBase.FormClosed
+    Private Sub ExitOnClose(sender As Object, e As System.EventArgs) Handles MyBase.FormClosed
         Environment.Exit(0)
     End Sub
 

@@ -4,7 +4,7 @@ Imports System.Xml
 Partial Public NotInheritable Class MainForm2
     Inherits Form
 
-    Private Sub SaveSelectedEntries(ByVal sender As Object, ByVal e As EventArgs) Handles _holdingsDeleteButton.Click
+    Private Sub DeleteSelectedHoldings(ByVal sender As Object, ByVal e As EventArgs) Handles _holdingsDeleteButton.Click
         ' An empty list returns before the confirmation prompt appears.
         If _holdingsList.Items.Count <= 0 Then
             Return
@@ -15,15 +15,15 @@ Partial Public NotInheritable Class MainForm2
         End If
         ' The first selected index is captured before any entry is removed.
         Try
-            Mode = _holdingsList.SelectedIndices(0)
+            ScrollRow = _holdingsList.SelectedIndices(0)
         Catch ex As Exception
         End Try
         Try
             For Each item As ListViewItem In _holdingsList.SelectedItems
-                Dim root As Object = SettingsDocument.DocumentElement
+                Dim root As Object = HoldingsDocument.DocumentElement
                 Dim name As String = item.Text
                 Dim path As String = StringTable.GetString(342390440) & name & StringTable.GetString(342390354)
-                Dim node As XmlNode = SettingsDocument.SelectSingleNode(path)
+                Dim node As XmlNode = HoldingsDocument.SelectSingleNode(path)
                 root.RemoveChild(node)
             Next
         Catch ex As Exception
@@ -31,21 +31,21 @@ Partial Public NotInheritable Class MainForm2
         End Try
         ' The save below runs even when the removal loop above threw, so entries removed before
         ' the failure are still written out.
-        Dim args As Object() = New Object() {Config.DocumentPath}
+        Dim args As Object() = New Object() {Config.HoldingsPath}
         Dim copyBack As Boolean() = New Boolean() {True}
         ' The path goes in through a by-reference argument of a late-bound call, and copyBack(0)
         ' reports whether the callee changed it. Only then is the new value copied back into
-        ' Config.DocumentPath.
-        NewLateBinding.LateCall(SettingsDocument, Nothing, StringTable.GetString(342390374), args, Nothing, Nothing, copyBack, True)
+        ' Config.HoldingsPath.
+        NewLateBinding.LateCall(HoldingsDocument, Nothing, StringTable.GetString(342390374), args, Nothing, Nothing, copyBack, True)
         If copyBack(0) Then
-            Config.DocumentPath = args(0)
+            Config.HoldingsPath = args(0)
         End If
         MsgBox(StringTable.GetString(342390095), MsgBoxStyle.Information, StringTable.GetString(342391453))
         _holdingsRefreshButton.Enabled = True
         _holdingsRefreshButton.PerformClick()
     End Sub
 
-    Private Sub RefreshSelectionState(ByVal sender As Object, ByVal e As EventArgs) Handles _watchEntryButton.Click
+    Private Sub ShowEntryForm(ByVal sender As Object, ByVal e As EventArgs) Handles _watchEntryButton.Click
         _watchList.Focus()
         ' Returning on an empty list keeps the focused-item reads below from running with no rows.
         If _watchList.Items.Count <= 0 Then
@@ -58,7 +58,7 @@ Partial Public NotInheritable Class MainForm2
         My.Forms.DigitEntryForm.ShowDialog()
     End Sub
 
-    Private Sub ApplyEntryChanges(ByVal sender As Object, ByVal e As EventArgs) Handles _watchEditButton.Click
+    Private Sub ShowEditForm(ByVal sender As Object, ByVal e As EventArgs) Handles _watchEditButton.Click
         _watchList.Focus()
         If _watchList.Items.Count <= 0 Then
             Return
@@ -68,7 +68,7 @@ Partial Public NotInheritable Class MainForm2
         My.Forms.EditForm.ShowDialog()
     End Sub
 
-    Private Sub ToggleEntryStatus(ByVal sender As Object, ByVal e As EventArgs) Handles _watchStatusButton.Click
+    Private Sub ShowStatusForm(ByVal sender As Object, ByVal e As EventArgs) Handles _watchStatusButton.Click
         _watchList.Focus()
         If _watchList.Items.Count <= 0 Then
             Return
@@ -78,12 +78,12 @@ Partial Public NotInheritable Class MainForm2
         My.Forms.StatusForm.ShowDialog()
     End Sub
 
-    Private Sub ReloadEntryList(ByVal sender As Object, ByVal e As EventArgs) Handles _watchAddButton.Click
+    Private Sub ShowScheduleForm(ByVal sender As Object, ByVal e As EventArgs) Handles _watchAddButton.Click
         _watchList.Focus()
         My.Forms.MainForm.ShowDialog()
     End Sub
 
-    Private Sub ProcessEntryUpdates(ByVal sender As Object, ByVal e As EventArgs) Handles _watchNoteButton.Click
+    Private Sub EditEntryNote(ByVal sender As Object, ByVal e As EventArgs) Handles _watchNoteButton.Click
         _watchList.Focus()
         If _watchList.Items.Count <= 0 Then
             Return
@@ -96,31 +96,31 @@ Partial Public NotInheritable Class MainForm2
         My.Forms.SettingsForm.NumericInput.Text = _watchList.FocusedItem.SubItems(0).Text
         My.Forms.SettingsForm.ValueTextBox.Text = _watchList.FocusedItem.SubItems(6).Text
         Try
-            Mode = _watchList.SelectedIndices(0)
+            ScrollRow = _watchList.SelectedIndices(0)
         Catch ex As Exception
         End Try
-        ' A failed lookup above leaves Mode unchanged. Index 0 is raised to 1, so rows 0 and 1
-        ' both reach the dialog as 1.
-        If Mode = 0 Then
-            Mode = 1
+        ' A failed lookup above leaves ScrollRow unchanged. Index 0 is raised to 1, so rows 0 and
+        ' 1 both reach the dialog as 1.
+        If ScrollRow = 0 Then
+            ScrollRow = 1
         End If
         My.Forms.SettingsForm.ShowDialog()
     End Sub
 
-    Private Sub StopWorkerThreads(ByVal sender As Object, ByVal e As EventArgs) Handles btnRefresh.Click
+    Private Sub RefreshWatchList(ByVal sender As Object, ByVal e As EventArgs) Handles btnRefresh.Click
         _watchList.Focus()
-        ' These lines abort and restart both threads rather than only stopping them. _exportThread
-        ' is rerun on LoadDocument.
-        If _loadThread.IsAlive Then
-            _loadThread.Abort()
+        ' These lines abort and restart both threads rather than only stopping them.
+        ' _watchListThread is rerun on LoadDocument.
+        If _indexRefreshThread.IsAlive Then
+            _indexRefreshThread.Abort()
         End If
-        _loadThread = New Thread(AddressOf WireEvents)
-        _loadThread.Start()
-        If _exportThread.IsAlive Then
-            _exportThread.Abort()
+        _indexRefreshThread = New Thread(AddressOf InvokeRefreshIndexStrip)
+        _indexRefreshThread.Start()
+        If _watchListThread.IsAlive Then
+            _watchListThread.Abort()
         End If
-        _exportThread = New Thread(AddressOf LoadDocument)
-        _exportThread.Start()
+        _watchListThread = New Thread(AddressOf LoadDocument)
+        _watchListThread.Start()
     End Sub
 
     Private Sub ShowEntryDetails(ByVal sender As Object, ByVal e As EventArgs) Handles _watchDetailsButton.Click
@@ -131,7 +131,7 @@ Partial Public NotInheritable Class MainForm2
         Process.Start(StringTable.GetString(342391253) & Mid(_watchList.FocusedItem.SubItems(0).Text, 1, 6) & StringTable.GetString(342391173))
     End Sub
 
-    Private Function FormatText(ByVal section As String, ByVal key As String) As String
+    Private Function ReadSetting(ByVal section As String, ByVal key As String) As String
         Dim length As Integer
         Dim size As Integer
         Dim buffer As String
@@ -153,7 +153,7 @@ Partial Public NotInheritable Class MainForm2
         Return buffer
     End Function
 
-    Private Function ResolveValue(ByVal section As String, ByVal key As String, ByVal value As String) As String
+    Private Function WriteSetting(ByVal section As String, ByVal key As String, ByVal value As String) As String
         Dim path As String
         path = Application.StartupPath & StringTable.GetString(342390049)
         ' A zero return means the write failed; the message then carries the last Win32 error
@@ -166,29 +166,29 @@ Partial Public NotInheritable Class MainForm2
         Return Nothing
     End Function
 
-    Private Sub ExportEntriesToFile(ByVal sender As Object, ByVal e As EventArgs) Handles AlwaysOnTopCheck.Click
+    Private Sub SaveAlwaysOnTop(ByVal sender As Object, ByVal e As EventArgs) Handles AlwaysOnTopCheck.Click
         Try
             ' The flag is written first, then applied to the window from the same check box.
-            ResolveValue(StringTable.GetString(342392823), StringTable.GetString(342392592), CStr(AlwaysOnTopCheck.Checked))
+            WriteSetting(StringTable.GetString(342392823), StringTable.GetString(342392592), CStr(AlwaysOnTopCheck.Checked))
             Me.TopMost = AlwaysOnTopCheck.Checked
         Catch ex As Exception
             MsgBox(StringTable.GetString(342389956) & ex.Message, MsgBoxStyle.Critical, StringTable.GetString(342391453))
         End Try
     End Sub
 
-    Private Sub SaveWindowSize(ByVal sender As Object, ByVal e As EventArgs) Handles RememberPositionCheck.Click
+    Private Sub SaveRememberPosition(ByVal sender As Object, ByVal e As EventArgs) Handles RememberPositionCheck.Click
         Try
-            ResolveValue(StringTable.GetString(342392823), StringTable.GetString(342392694), CStr(RememberPositionCheck.Checked))
+            WriteSetting(StringTable.GetString(342392823), StringTable.GetString(342392694), CStr(RememberPositionCheck.Checked))
             ' Both values are stored as the two numbers joined by the separator; X=100, Y=50 gives
             ' 100, the separator, then 50.
-            ResolveValue(StringTable.GetString(342392823), StringTable.GetString(342392679), (CStr(Me.Location.X) & StringTable.GetString(342392181) & CStr(Me.Location.Y)))
-            ResolveValue(StringTable.GetString(342392823), StringTable.GetString(342392581), (CStr(Me.Size.Width) & StringTable.GetString(342392181) & CStr(Me.Size.Height)))
+            WriteSetting(StringTable.GetString(342392823), StringTable.GetString(342392679), (CStr(Me.Location.X) & StringTable.GetString(342392181) & CStr(Me.Location.Y)))
+            WriteSetting(StringTable.GetString(342392823), StringTable.GetString(342392581), (CStr(Me.Size.Width) & StringTable.GetString(342392181) & CStr(Me.Size.Height)))
         Catch ex As Exception
             MsgBox(StringTable.GetString(342389956) & ex.Message, MsgBoxStyle.Critical, StringTable.GetString(342391453))
         End Try
     End Sub
 
-    Private Sub BuildReportText(ByVal sender As Object, ByVal e As EventArgs) Handles RememberColumnsCheck.Click
+    Private Sub SaveRememberColumns(ByVal sender As Object, ByVal e As EventArgs) Handles RememberColumnsCheck.Click
         Dim i As Integer
         Dim j As Integer
         Try
@@ -206,9 +206,9 @@ Partial Public NotInheritable Class MainForm2
                 secondaryWidths = secondaryWidths & CStr(_watchList.Columns(j).Width) & StringTable.GetString(342392181)
             Next
             secondaryWidths = Mid(secondaryWidths, 1, Len(secondaryWidths) - 1)
-            ResolveValue(StringTable.GetString(342392823), StringTable.GetString(342392705), CStr(RememberColumnsCheck.Checked))
-            ResolveValue(StringTable.GetString(342392823), StringTable.GetString(342392375), primaryWidths)
-            ResolveValue(StringTable.GetString(342392823), StringTable.GetString(342392275), secondaryWidths)
+            WriteSetting(StringTable.GetString(342392823), StringTable.GetString(342392705), CStr(RememberColumnsCheck.Checked))
+            WriteSetting(StringTable.GetString(342392823), StringTable.GetString(342392375), primaryWidths)
+            WriteSetting(StringTable.GetString(342392823), StringTable.GetString(342392275), secondaryWidths)
             ' This runs only after all three keys are written.
             Me.LoadColumns()
         Catch ex As Exception
@@ -216,15 +216,15 @@ Partial Public NotInheritable Class MainForm2
         End Try
     End Sub
 
-    Private Sub RunTimedRefresh(ByVal sender As Object, ByVal e As EventArgs) Handles RefreshIntervalCombo.SelectionChangeCommitted
+    Private Sub SaveRefreshInterval(ByVal sender As Object, ByVal e As EventArgs) Handles RefreshIntervalCombo.SelectionChangeCommitted
         Try
-            ResolveValue(StringTable.GetString(342392823), StringTable.GetString(342392739), RefreshIntervalCombo.Text)
+            WriteSetting(StringTable.GetString(342392823), StringTable.GetString(342392739), RefreshIntervalCombo.Text)
             If CDbl(RefreshIntervalCombo.Text) <> 0 Then
                 RefreshTimer.Enabled = True
                 ' The interval is read back from the INI key just written, not from the combo
                 ' text. Seconds become milliseconds, so 2.5 gives 2500. The key is written before
                 ' the text is parsed, so text that fails to parse is still stored.
-                RefreshTimer.Interval = CInt(Math.Round(CDbl(FormatText(StringTable.GetString(342392823), StringTable.GetString(342392739))) * 1000))
+                RefreshTimer.Interval = CInt(Math.Round(CDbl(ReadSetting(StringTable.GetString(342392823), StringTable.GetString(342392739))) * 1000))
             Else
                 RefreshTimer.Enabled = False
             End If
@@ -233,12 +233,12 @@ Partial Public NotInheritable Class MainForm2
         End Try
     End Sub
 
-    Private Sub RunTimedCheck(ByVal sender As Object, ByVal e As EventArgs) Handles IndexIntervalCombo.SelectionChangeCommitted
+    Private Sub SaveIndexInterval(ByVal sender As Object, ByVal e As EventArgs) Handles IndexIntervalCombo.SelectionChangeCommitted
         Try
-            ResolveValue(StringTable.GetString(342392823), StringTable.GetString(342392649), IndexIntervalCombo.Text)
+            WriteSetting(StringTable.GetString(342392823), StringTable.GetString(342392649), IndexIntervalCombo.Text)
             If CDbl(IndexIntervalCombo.Text) <> 0 Then
                 IndexTimer.Enabled = True
-                IndexTimer.Interval = CInt(Math.Round(CDbl(FormatText(StringTable.GetString(342392823), StringTable.GetString(342392649))) * 1000))
+                IndexTimer.Interval = CInt(Math.Round(CDbl(ReadSetting(StringTable.GetString(342392823), StringTable.GetString(342392649))) * 1000))
             Else
                 IndexTimer.Enabled = False
             End If
@@ -247,65 +247,65 @@ Partial Public NotInheritable Class MainForm2
         End Try
     End Sub
 
-    Private Sub ManageWorkerThreads(ByVal sender As Object, ByVal e As EventArgs) Handles FontSizeCombo.SelectionChangeCommitted
+    Private Sub SaveFontSize(ByVal sender As Object, ByVal e As EventArgs) Handles FontSizeCombo.SelectionChangeCommitted
         Try
-            ResolveValue(StringTable.GetString(342392823), StringTable.GetString(342392766), FontSizeCombo.Text)
-            ' RefreshInterval is set before the worker threads are restarted below.
-            RefreshInterval = CInt(FontSizeCombo.Text)
+            WriteSetting(StringTable.GetString(342392823), StringTable.GetString(342392766), FontSizeCombo.Text)
+            ' BaseFontSize is set before the worker threads are restarted below.
+            BaseFontSize = CInt(FontSizeCombo.Text)
             Me.UpdateFonts()
-            ' Any live loader and monitor are aborted before replacements start, so each field
+            ' Any live index refresh and holdings load are aborted before replacements start, so each field
             ' holds only the newest thread.
-            If _loadThread.IsAlive Then
-                _loadThread.Abort()
+            If _indexRefreshThread.IsAlive Then
+                _indexRefreshThread.Abort()
             End If
-            _loadThread = New Thread(AddressOf WireEvents)
-            _loadThread.Start()
-            If _monitor.IsAlive Then
-                _monitor.Abort()
+            _indexRefreshThread = New Thread(AddressOf InvokeRefreshIndexStrip)
+            _indexRefreshThread.Start()
+            If _holdingsThread.IsAlive Then
+                _holdingsThread.Abort()
             End If
-            _monitor = New Thread(AddressOf LoadSettings)
-            _monitor.Start()
+            _holdingsThread = New Thread(AddressOf LoadHoldings)
+            _holdingsThread.Start()
         Catch ex As Exception
             MsgBox(StringTable.GetString(342389956) & ex.Message, MsgBoxStyle.Critical, StringTable.GetString(342391453))
         End Try
     End Sub
 
-    Private Sub RunStartupSequence(ByVal sender As Object, ByVal e As EventArgs) Handles ResetButton.Click
+    Private Sub ResetSettings(ByVal sender As Object, ByVal e As EventArgs) Handles ResetButton.Click
         Try
-            ResolveValue(StringTable.GetString(342392823), StringTable.GetString(342392592), StringTable.GetString(342392624))
+            WriteSetting(StringTable.GetString(342392823), StringTable.GetString(342392592), StringTable.GetString(342392624))
             ' The key is written first; the window and both check boxes are then cleared to match
             ' the reset.
             Me.TopMost = False
             AlwaysOnTopCheck.Checked = False
             RememberPositionCheck.Checked = False
-            ResolveValue(StringTable.GetString(342392823), StringTable.GetString(342392694), CStr(RememberPositionCheck.Checked))
+            WriteSetting(StringTable.GetString(342392823), StringTable.GetString(342392694), CStr(RememberPositionCheck.Checked))
             RememberColumnsCheck.Checked = False
-            ResolveValue(StringTable.GetString(342392823), StringTable.GetString(342392705), CStr(RememberColumnsCheck.Checked))
+            WriteSetting(StringTable.GetString(342392823), StringTable.GetString(342392705), CStr(RememberColumnsCheck.Checked))
             Me.LoadColumns()
             ' The INI keys get values from the string table, while the controls are set to 30, 60
             ' and 10. The timers therefore get 30000 ms and 60000 ms, taken from the combo text.
-            ResolveValue(StringTable.GetString(342392823), StringTable.GetString(342392739), StringTable.GetString(342389997))
+            WriteSetting(StringTable.GetString(342392823), StringTable.GetString(342392739), StringTable.GetString(342389997))
             RefreshIntervalCombo.Text = CStr(30)
             RefreshTimer.Enabled = True
             RefreshTimer.Interval = CInt(Math.Round(CDbl(RefreshIntervalCombo.Text) * 1000))
-            ResolveValue(StringTable.GetString(342392823), StringTable.GetString(342392649), StringTable.GetString(342389983))
+            WriteSetting(StringTable.GetString(342392823), StringTable.GetString(342392649), StringTable.GetString(342389983))
             IndexIntervalCombo.Text = CStr(60)
             IndexTimer.Enabled = True
             IndexTimer.Interval = CInt(Math.Round(CDbl(IndexIntervalCombo.Text) * 1000))
-            ResolveValue(StringTable.GetString(342392823), StringTable.GetString(342392766), StringTable.GetString(342389988))
+            WriteSetting(StringTable.GetString(342392823), StringTable.GetString(342392766), StringTable.GetString(342389988))
             FontSizeCombo.Text = CStr(10)
-            RefreshInterval = 10
+            BaseFontSize = 10
             Me.UpdateFonts()
-            If _loadThread.IsAlive Then
-                _loadThread.Abort()
+            If _indexRefreshThread.IsAlive Then
+                _indexRefreshThread.Abort()
             End If
-            _loadThread = New Thread(AddressOf WireEvents)
-            _loadThread.Start()
-            If _monitor.IsAlive Then
-                _monitor.Abort()
+            _indexRefreshThread = New Thread(AddressOf InvokeRefreshIndexStrip)
+            _indexRefreshThread.Start()
+            If _holdingsThread.IsAlive Then
+                _holdingsThread.Abort()
             End If
-            _monitor = New Thread(AddressOf LoadSettings)
-            _monitor.Start()
+            _holdingsThread = New Thread(AddressOf LoadHoldings)
+            _holdingsThread.Start()
             MsgBox(StringTable.GetString(342390010), MsgBoxStyle.Information, StringTable.GetString(342391453))
         Catch ex As Exception
             MsgBox(StringTable.GetString(342389905) & ex.Message, MsgBoxStyle.Critical, StringTable.GetString(342391453))

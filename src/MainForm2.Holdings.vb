@@ -6,25 +6,25 @@ Partial Public NotInheritable Class MainForm2
 
     Private Sub BuildFundRows()
 
-        Dim yh_iteml As ListViewItem
+        Dim fundItem As ListViewItem
         Dim htmlDoc As Object
-        Dim By As FundQuote
-        Dim jzl As List(Of String)
-        Dim xjz As XmlNode
-        Dim eh As Double
-        Dim valuationText As String, qssj As String, jsonText As String
+        Dim estimate As FundQuote
+        Dim estimateColumns As List(Of String)
+        Dim fundNode As XmlNode
+        Dim dailyChange As Double
+        Dim valuationText As String, pageDate As String, jsonText As String
         Dim totalChange As Double
-        Dim fxulist As List(Of String)
-        Dim profit As Double, zsz As Double, holdingValue As Double, totalDifference As Double
+        Dim nodeValues As List(Of String)
+        Dim profit As Double, totalProfit As Double, holdingValue As Double, totalDifference As Double
         Dim historyRequest As Object, quoteRequest As Object
         Dim iColumn As Integer
         Dim marketValue As Double, difference As Double
         Dim responseText As Object
         Dim totalHolding As Double, totalMarketValue As Double
-        Dim eA As XmlElement
-        Dim m_xmlNode As String
-        Dim Result As Object()
-        Dim CollectedTypes As Boolean()
+        Dim root As XmlElement
+        Dim fundName As String
+        Dim callArgs As Object()
+        Dim copyBack As Boolean()
 
         ' Controls stay disabled while the list is rebuilt, so no other action runs against a
         ' half-filled list.
@@ -54,16 +54,16 @@ Partial Public NotInheritable Class MainForm2
 
         ' Every child of the root element is treated as one fund. Each needs the code attribute
         ' and child nodes 0 and 1, while child node 2 is optional.
-        eA = SettingsDocument.DocumentElement
-        _settingsNodes = eA.ChildNodes
+        root = HoldingsDocument.DocumentElement
+        _holdingNodes = root.ChildNodes
 
-        For Each xjz In _settingsNodes
+        For Each fundNode In _holdingNodes
             ' Fresh objects are created for every fund, so nothing from the previous fund's page
             ' or response carries over.
             htmlDoc = CreateObject(StringTable.GetString(342391336), String.Empty)
             historyRequest = CreateObject(StringTable.GetString(342391085), String.Empty)
             NewLateBinding.LateSet(htmlDoc, Nothing, StringTable.GetString(342391832), New Object() {StringTable.GetString(342391849)}, Nothing, Nothing)
-            NewLateBinding.LateCall(historyRequest, Nothing, StringTable.GetString(342392189), New Object() {StringTable.GetString(342392072), (StringTable.GetString(342391253) & Mid(xjz.Attributes.GetNamedItem(StringTable.GetString(342391290)).Value, 1, 6) & StringTable.GetString(342391173)), True}, Nothing, Nothing, Nothing, True)
+            NewLateBinding.LateCall(historyRequest, Nothing, StringTable.GetString(342392189), New Object() {StringTable.GetString(342392072), (StringTable.GetString(342391253) & Mid(fundNode.Attributes.GetNamedItem(StringTable.GetString(342391290)).Value, 1, 6) & StringTable.GetString(342391173)), True}, Nothing, Nothing, Nothing, True)
             NewLateBinding.LateCall(historyRequest, Nothing, StringTable.GetString(342391947), New Object(0) {}, Nothing, Nothing, Nothing, True)
             ' Spins until the request reports state 4, pumping messages so the form keeps
             ' painting. There is no timeout or retry limit: only state 4 ends the loop, and the
@@ -73,226 +73,226 @@ Partial Public NotInheritable Class MainForm2
             End While
             responseText = NewLateBinding.LateGet(historyRequest, Nothing, StringTable.GetString(342392247), New Object() {}, Nothing, Nothing, Nothing)
             If responseText <> String.Empty Then
-                Result = New Object() {responseText}
-                CollectedTypes = New Boolean() {True}
+                callArgs = New Object() {responseText}
+                copyBack = New Boolean() {True}
                 ' A late-bound call may write back into its argument array. responseText is
                 ' replaced only when the call reports that copy-back took place, and the call is
                 ' skipped for an empty response.
-                NewLateBinding.LateCall(htmlDoc, Nothing, StringTable.GetString(342391162), Result, Nothing, Nothing, CollectedTypes, True)
-                If CollectedTypes(0) Then
-                    responseText = Result(0)
+                NewLateBinding.LateCall(htmlDoc, Nothing, StringTable.GetString(342391162), callArgs, Nothing, Nothing, copyBack, True)
+                If copyBack(0) Then
+                    responseText = callArgs(0)
                 End If
             End If
 
             quoteRequest = CreateObject(StringTable.GetString(342391085), String.Empty)
             ' Only the first six characters of the code attribute go into both request addresses.
             ' The row itself shows the full attribute.
-            NewLateBinding.LateCall(quoteRequest, Nothing, StringTable.GetString(342392189), New Object() {StringTable.GetString(342392072), (StringTable.GetString(342391109) & Mid(xjz.Attributes.GetNamedItem(StringTable.GetString(342391290)).Value, 1, 6) & StringTable.GetString(342391148)), True}, Nothing, Nothing, Nothing, True)
+            NewLateBinding.LateCall(quoteRequest, Nothing, StringTable.GetString(342392189), New Object() {StringTable.GetString(342392072), (StringTable.GetString(342391109) & Mid(fundNode.Attributes.GetNamedItem(StringTable.GetString(342391290)).Value, 1, 6) & StringTable.GetString(342391148)), True}, Nothing, Nothing, Nothing, True)
             NewLateBinding.LateCall(quoteRequest, Nothing, StringTable.GetString(342391947), New Object(0) {}, Nothing, Nothing, Nothing, True)
             While NewLateBinding.LateGet(quoteRequest, Nothing, StringTable.GetString(342392302), New Object() {}, Nothing, Nothing, Nothing) <> 4
                 Application.DoEvents()
             End While
             jsonText = NewLateBinding.LateGet(quoteRequest, Nothing, StringTable.GetString(342392247), New Object() {}, Nothing, Nothing, Nothing).ToString()
 
-            By = New FundQuote()
-            jzl = New List(Of String)()
+            estimate = New FundQuote()
+            estimateColumns = New List(Of String)()
 
-            ' A response of 10 characters or fewer is taken as having no live estimate. jzl then
-            ' gets three placeholders, because the three columns after column 8 read jzl(0) to
-            ' jzl(2) for every fund.
+            ' A response of 10 characters or fewer is taken as having no live estimate. estimateColumns then
+            ' gets three placeholders, because the three columns after column 8 read estimateColumns(0) to
+            ' estimateColumns(2) for every fund.
             If Len(jsonText) <= 10 Then
                 If NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391055)}, Nothing, Nothing, Nothing), New Object() {4}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString() Like StringTable.GetString(342391060) Then
                     ' Which cell holds the date depends on whether cell 4 matches that text,
                     ' giving index 8 or 7. The text keeps everything but the first 6 and last 1
                     ' characters. For example, 20 characters become 13.
-                    qssj = Mid(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391417)}, Nothing, Nothing, Nothing), New Object() {8}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString(), 7, Len(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391417)}, Nothing, Nothing, Nothing), New Object() {8}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString()) - 7)
+                    pageDate = Mid(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391417)}, Nothing, Nothing, Nothing), New Object() {8}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString(), 7, Len(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391417)}, Nothing, Nothing, Nothing), New Object() {8}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString()) - 7)
                 Else
-                    qssj = Mid(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391417)}, Nothing, Nothing, Nothing), New Object() {7}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString(), 7, Len(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391417)}, Nothing, Nothing, Nothing), New Object() {7}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString()) - 7)
+                    pageDate = Mid(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391417)}, Nothing, Nothing, Nothing), New Object() {7}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString(), 7, Len(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391417)}, Nothing, Nothing, Nothing), New Object() {7}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString()) - 7)
                 End If
-                jzl.Add(StringTable.GetString(342391355))
-                jzl.Add(StringTable.GetString(342391355))
-                jzl.Add(StringTable.GetString(342391355))
+                estimateColumns.Add(StringTable.GetString(342391355))
+                estimateColumns.Add(StringTable.GetString(342391355))
+                estimateColumns.Add(StringTable.GetString(342391355))
             Else
                 If NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391055)}, Nothing, Nothing, Nothing), New Object() {4}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString() Like StringTable.GetString(342391060) Then
-                    qssj = Mid(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391417)}, Nothing, Nothing, Nothing), New Object() {8}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString(), 7, Len(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391417)}, Nothing, Nothing, Nothing), New Object() {8}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString()) - 7)
+                    pageDate = Mid(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391417)}, Nothing, Nothing, Nothing), New Object() {8}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString(), 7, Len(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391417)}, Nothing, Nothing, Nothing), New Object() {8}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString()) - 7)
                 Else
-                    qssj = Mid(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391417)}, Nothing, Nothing, Nothing), New Object() {7}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString(), 7, Len(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391417)}, Nothing, Nothing, Nothing), New Object() {7}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString()) - 7)
+                    pageDate = Mid(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391417)}, Nothing, Nothing, Nothing), New Object() {7}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString(), 7, Len(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391417)}, Nothing, Nothing, Nothing), New Object() {7}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing).ToString()) - 7)
                 End If
                 ' Drops 8 leading and 2 trailing characters around the JSON body. For example, 60
                 ' characters become the 50 starting at index 8. This branch runs only for lengths
                 ' above 10, so the length argument is at least 1.
                 jsonText = Mid(Trim(jsonText), 9, Len(Trim(jsonText)) - 10)
                 Dim serializer As New JavaScriptSerializer()
-                By = serializer.Deserialize(Of FundQuote)(jsonText)
+                estimate = serializer.Deserialize(Of FundQuote)(jsonText)
                 ' A rate that already matches this text is shown as is. Any other rate gets the
                 ' prefix that later decides red colouring.
-                If By.gszzl Like StringTable.GetString(342391328) Then
-                    jzl.Add(By.gsz)
-                    jzl.Add((By.gszzl & StringTable.GetString(342392239)))
-                    jzl.Add(By.gztime)
+                If estimate.gszzl Like StringTable.GetString(342391328) Then
+                    estimateColumns.Add(estimate.gsz)
+                    estimateColumns.Add((estimate.gszzl & StringTable.GetString(342392239)))
+                    estimateColumns.Add(estimate.gztime)
                 Else
-                    jzl.Add(By.gsz)
-                    jzl.Add((StringTable.GetString(342391939) & By.gszzl & StringTable.GetString(342392239)))
-                    jzl.Add(By.gztime)
+                    estimateColumns.Add(estimate.gsz)
+                    estimateColumns.Add((StringTable.GetString(342391939) & estimate.gszzl & StringTable.GetString(342392239)))
+                    estimateColumns.Add(estimate.gztime)
                 End If
             End If
 
-            yh_iteml = New ListViewItem(xjz.Attributes.GetNamedItem(StringTable.GetString(342391290)).Value)
-            yh_iteml.UseItemStyleForSubItems = False
+            fundItem = New ListViewItem(fundNode.Attributes.GetNamedItem(StringTable.GetString(342391290)).Value)
+            fundItem.UseItemStyleForSubItems = False
             ' Cells 1, 12 and 14 are fixed positions in the collection taken from the loaded page.
             ' A change in the page layout shifts every value read here.
-            m_xmlNode = CStr(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {1}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing))
+            fundName = CStr(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {1}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing))
             ' Sub item order is fixed and later code indexes it by number. 0 is the code, 1 is the
             ' name, 2 and 3 are child nodes 0 and 1, 4 is cost, 5 is difference, 6 is rate, 7 is
-            ' market value, 8 is valuation, 9 to 11 come from jzl, 12 is the daily change and 13
+            ' market value, 8 is valuation, 9 to 11 come from estimateColumns, 12 is the daily change and 13
             ' is child node 2. Adding or reordering a column breaks the colouring and the read of
             ' column 3.
-            yh_iteml.SubItems.Add(m_xmlNode)
-            fxulist = New List(Of String)()
-            yh_iteml.SubItems.Add(xjz.ChildNodes(0).InnerText)
-            yh_iteml.SubItems.Add(xjz.ChildNodes(1).InnerText)
-            fxulist.Add(xjz.ChildNodes(0).InnerText)
-            fxulist.Add(xjz.ChildNodes(1).InnerText)
+            fundItem.SubItems.Add(fundName)
+            nodeValues = New List(Of String)()
+            fundItem.SubItems.Add(fundNode.ChildNodes(0).InnerText)
+            fundItem.SubItems.Add(fundNode.ChildNodes(1).InnerText)
+            nodeValues.Add(fundNode.ChildNodes(0).InnerText)
+            nodeValues.Add(fundNode.ChildNodes(1).InnerText)
             ' Child node 0 is used as the unit cost and child node 1 as the unit count. For
             ' example, 1.25 × 800 = 1000.
-            holdingValue = CDbl(fxulist(0)) * CDbl(fxulist(1))
+            holdingValue = CDbl(nodeValues(0)) * CDbl(nodeValues(1))
             totalHolding += holdingValue
-            yh_iteml.SubItems.Add(CStr(Math.Round(holdingValue)))
-            marketValue = CDbl(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {12}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing) * fxulist(1))
+            fundItem.SubItems.Add(CStr(Math.Round(holdingValue)))
+            marketValue = CDbl(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {12}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing) * nodeValues(1))
             totalMarketValue += Math.Round(marketValue, 2)
             ' Both sides are taken after rounding, so the row difference and totalDifference match
             ' the displayed cost and market value.
             difference = Math.Round(marketValue, 2) - Math.Round(holdingValue)
             totalDifference += difference
-            yh_iteml.SubItems.Add(CStr(Math.Round(difference, 2)))
+            fundItem.SubItems.Add(CStr(Math.Round(difference, 2)))
             ' This is Double division. A holding whose rounded cost is zero gives Infinity or NaN
             ' here instead of raising an exception.
-            yh_iteml.SubItems.Add(Math.Round(difference / Math.Round(holdingValue), 4).ToString(StringTable.GetString(342390992)))
-            yh_iteml.SubItems.Add(CStr(Math.Round(marketValue, 2)))
+            fundItem.SubItems.Add(Math.Round(difference / Math.Round(holdingValue), 4).ToString(StringTable.GetString(342390992)))
+            fundItem.SubItems.Add(CStr(Math.Round(marketValue, 2)))
             valuationText = CStr(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {14}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing))
 
             If Len(jsonText) <= 10 Then
                 If valuationText Like StringTable.GetString(342391328) Then
-                    valuationText = CStr(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {12}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing) & StringTable.GetString(342391196) & qssj & StringTable.GetString(342392230) & NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {14}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing) & StringTable.GetString(342391218))
+                    valuationText = CStr(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {12}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing) & StringTable.GetString(342391196) & pageDate & StringTable.GetString(342392230) & NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {14}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing) & StringTable.GetString(342391218))
                 Else
-                    valuationText = CStr(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {12}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing) & StringTable.GetString(342391196) & qssj & StringTable.GetString(342391205) & NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {14}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing) & StringTable.GetString(342391218))
+                    valuationText = CStr(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {12}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing) & StringTable.GetString(342391196) & pageDate & StringTable.GetString(342391205) & NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {14}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing) & StringTable.GetString(342391218))
                 End If
             Else
                 If valuationText Like StringTable.GetString(342391328) Then
-                    valuationText = CStr(Math.Round(By.dwjz) & StringTable.GetString(342391196) & By.jzrq & StringTable.GetString(342392230) & NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {14}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing) & StringTable.GetString(342391218))
+                    valuationText = CStr(Math.Round(estimate.dwjz) & StringTable.GetString(342391196) & estimate.jzrq & StringTable.GetString(342392230) & NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {14}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing) & StringTable.GetString(342391218))
                 Else
-                    valuationText = CStr(Math.Round(By.dwjz) & StringTable.GetString(342391196) & By.jzrq & StringTable.GetString(342391205) & NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {14}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing) & StringTable.GetString(342391218))
+                    valuationText = CStr(Math.Round(estimate.dwjz) & StringTable.GetString(342391196) & estimate.jzrq & StringTable.GetString(342391205) & NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {14}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing) & StringTable.GetString(342391218))
                 End If
             End If
 
-            yh_iteml.SubItems.Add(valuationText)
+            fundItem.SubItems.Add(valuationText)
             If valuationText Like StringTable.GetString(342391939) Then
-                yh_iteml.SubItems(8).ForeColor = Color.Red
+                fundItem.SubItems(8).ForeColor = Color.Red
             Else
-                yh_iteml.SubItems(8).ForeColor = Color.Green
+                fundItem.SubItems(8).ForeColor = Color.Green
             End If
-            yh_iteml.SubItems.Add(jzl(0))
-            yh_iteml.SubItems.Add(jzl(1))
-            yh_iteml.SubItems.Add(jzl(2))
+            fundItem.SubItems.Add(estimateColumns(0))
+            fundItem.SubItems.Add(estimateColumns(1))
+            fundItem.SubItems.Add(estimateColumns(2))
 
             If Len(jsonText) <= 10 Then
-                eh = 0
+                dailyChange = 0
             Else
                 ' Estimated change for the day is (estimate − last net value) × units. For
                 ' example, (1.05 − 1.00) × 1000 = 50.
-                eh = (CDbl(By.gsz) - By.dwjz) * CDbl(fxulist(1))
+                dailyChange = (CDbl(estimate.gsz) - estimate.dwjz) * CDbl(nodeValues(1))
             End If
 
             ' Without an estimate, column 12 gets the placeholder and the fund adds nothing to
             ' totalChange.
             If Len(jsonText) <= 10 Then
-                yh_iteml.SubItems.Add(StringTable.GetString(342391355))
-                eh = 0
+                fundItem.SubItems.Add(StringTable.GetString(342391355))
+                dailyChange = 0
             Else
                 ' This compares the net value date from the estimate with the date read from the
                 ' page, in the unit named by the first argument. A result below 1 means the page
                 ' is not newer, so the estimated daily change is shown. Otherwise column 8 is
-                ' rebuilt from the page, the actual gain is booked into zsz, and eh is reset so it
+                ' rebuilt from the page, the actual gain is booked into totalProfit, and dailyChange is reset so it
                 ' stays out of totalChange.
-                If DateDiff(StringTable.GetString(342390984), By.jzrq, qssj, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) < 1 Then
-                    If eh > 0 Then
-                        yh_iteml.SubItems.Add(StringTable.GetString(342391939) & CStr(Math.Round(eh, 2)))
+                If DateDiff(StringTable.GetString(342390984), estimate.jzrq, pageDate, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) < 1 Then
+                    If dailyChange > 0 Then
+                        fundItem.SubItems.Add(StringTable.GetString(342391939) & CStr(Math.Round(dailyChange, 2)))
                     Else
-                        yh_iteml.SubItems.Add(CStr(Math.Round(eh, 2)))
+                        fundItem.SubItems.Add(CStr(Math.Round(dailyChange, 2)))
                     End If
                 Else
                     If CBool(NewLateBinding.LateGet(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {14}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing), Nothing, StringTable.GetString(342391226), New Object() {StringTable.GetString(342391328)}, Nothing, Nothing, Nothing)) Then
-                        yh_iteml.SubItems(8).Text = CStr(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {12}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing) & StringTable.GetString(342391196) & qssj & StringTable.GetString(342392230) & NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {14}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing) & StringTable.GetString(342391218))
-                        yh_iteml.SubItems(8).ForeColor = Color.Green
+                        fundItem.SubItems(8).Text = CStr(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {12}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing) & StringTable.GetString(342391196) & pageDate & StringTable.GetString(342392230) & NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {14}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing) & StringTable.GetString(342391218))
+                        fundItem.SubItems(8).ForeColor = Color.Green
                     Else
-                        yh_iteml.SubItems(8).Text = CStr(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {12}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing) & StringTable.GetString(342391196) & qssj & StringTable.GetString(342391205) & NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {14}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing) & StringTable.GetString(342391218))
-                        yh_iteml.SubItems(8).ForeColor = Color.Red
+                        fundItem.SubItems(8).Text = CStr(NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {12}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing) & StringTable.GetString(342391196) & pageDate & StringTable.GetString(342391205) & NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {14}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing) & StringTable.GetString(342391218))
+                        fundItem.SubItems(8).ForeColor = Color.Red
                     End If
                     ' Realised gain is (page value − last net value) × the text of column 3, the
                     ' unit count. For example, (1.10 − 1.00) × 500 = 50.
-                    profit = CDbl((NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {12}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing) - By.dwjz) * yh_iteml.SubItems(3).Text)
+                    profit = CDbl((NewLateBinding.LateGet(NewLateBinding.LateIndexGet(NewLateBinding.LateGet(htmlDoc, Nothing, StringTable.GetString(342391394), New Object() {StringTable.GetString(342391185)}, Nothing, Nothing, Nothing), New Object() {12}, Nothing), Nothing, StringTable.GetString(342391297), New Object() {}, Nothing, Nothing, Nothing) - estimate.dwjz) * fundItem.SubItems(3).Text)
                     If profit > 0 Then
-                        yh_iteml.SubItems.Add(StringTable.GetString(342391236) & CStr(Math.Round(profit, 2)))
-                        yh_iteml.SubItems(12).ForeColor = Color.Red
+                        fundItem.SubItems.Add(StringTable.GetString(342391236) & CStr(Math.Round(profit, 2)))
+                        fundItem.SubItems(12).ForeColor = Color.Red
                     ElseIf profit < 0 Then
-                        yh_iteml.SubItems.Add(StringTable.GetString(342391313) & CStr(Math.Round(profit, 2)))
-                        yh_iteml.SubItems(12).ForeColor = Color.Green
+                        fundItem.SubItems.Add(StringTable.GetString(342391313) & CStr(Math.Round(profit, 2)))
+                        fundItem.SubItems(12).ForeColor = Color.Green
                     Else
                         ' A zero gain gets the same prefix as a loss and keeps the default colour.
-                        yh_iteml.SubItems.Add(StringTable.GetString(342391313) & CStr(Math.Round(profit, 2)))
+                        fundItem.SubItems.Add(StringTable.GetString(342391313) & CStr(Math.Round(profit, 2)))
                     End If
-                    zsz += profit
-                    eh = 0
+                    totalProfit += profit
+                    dailyChange = 0
                 End If
             End If
 
             ' When child node 2 is absent, a default text fills column 13 so that every row has
             ' the same number of columns.
-            If xjz.ChildNodes(2) IsNot Nothing Then
-                yh_iteml.SubItems.Add(xjz.ChildNodes(2).InnerText)
+            If fundNode.ChildNodes(2) IsNot Nothing Then
+                fundItem.SubItems.Add(fundNode.ChildNodes(2).InnerText)
             Else
-                yh_iteml.SubItems.Add(StringTable.GetString(342391046))
+                fundItem.SubItems.Add(StringTable.GetString(342391046))
             End If
 
-            totalChange += eh
+            totalChange += dailyChange
             ' The running total is rounded to 2 places after every addition, so the rounding
             ' carries into each later step.
             totalChange = Math.Round(totalChange, 2)
 
-            If jzl(1) Like StringTable.GetString(342391939) Then
-                yh_iteml.SubItems(9).ForeColor = Color.Red
-                yh_iteml.SubItems(10).ForeColor = Color.Red
-            ElseIf jzl(1) Like StringTable.GetString(342391328) Then
-                yh_iteml.SubItems(9).ForeColor = Color.Green
-                yh_iteml.SubItems(10).ForeColor = Color.Green
+            If estimateColumns(1) Like StringTable.GetString(342391939) Then
+                fundItem.SubItems(9).ForeColor = Color.Red
+                fundItem.SubItems(10).ForeColor = Color.Red
+            ElseIf estimateColumns(1) Like StringTable.GetString(342391328) Then
+                fundItem.SubItems(9).ForeColor = Color.Green
+                fundItem.SubItems(10).ForeColor = Color.Green
             End If
 
-            ' Only a non-zero eh recolours column 12. When eh was reset, the colour set for the
+            ' Only a non-zero dailyChange recolours column 12. When dailyChange was reset, the colour set for the
             ' realised gain stays.
-            If eh <> 0 Then
-                If eh.ToString() Like StringTable.GetString(342391328) Then
-                    yh_iteml.SubItems(12).ForeColor = Color.Green
+            If dailyChange <> 0 Then
+                If dailyChange.ToString() Like StringTable.GetString(342391328) Then
+                    fundItem.SubItems(12).ForeColor = Color.Green
                 Else
-                    yh_iteml.SubItems(12).ForeColor = Color.Red
+                    fundItem.SubItems(12).ForeColor = Color.Red
                 End If
             End If
 
             ' The count is taken before the add, so rows at even 0-based positions are shaded.
             ' Only sub items present at this point get the shade.
             If _holdingsList.Items.Count Mod 2 = 0 Then
-                For iColumn = 0 To yh_iteml.SubItems.Count - 1
-                    yh_iteml.SubItems(iColumn).BackColor = Color.FromArgb(245, 245, 245)
+                For iColumn = 0 To fundItem.SubItems.Count - 1
+                    fundItem.SubItems(iColumn).BackColor = Color.FromArgb(245, 245, 245)
                 Next
             End If
-            _holdingsList.Items.Add(yh_iteml)
+            _holdingsList.Items.Add(fundItem)
             _holdingsList.Items(_holdingsList.Items.Count - 1).EnsureVisible()
         Next
 
-        ' Mode holds a position to scroll back to, and the row shown is Mode − 1. -1 means there
-        ' is nothing to restore.
-        If Mode > -1 And _holdingsList.Items.Count > Mode Then
-            _holdingsList.Items(Mode - 1).EnsureVisible()
-            Mode = -1 '取消所选行的记录
+        ' ScrollRow holds a position to scroll back to, and the row shown is ScrollRow − 1. -1
+        ' means there is nothing to restore.
+        If ScrollRow > -1 And _holdingsList.Items.Count > ScrollRow Then
+            _holdingsList.Items(ScrollRow - 1).EnsureVisible()
+            ScrollRow = -1 '取消所选行的记录
         End If
 
         TotalHoldingLabel.Text = StringTable.GetString(342390932) & CStr(Math.Round(totalHolding))
@@ -325,24 +325,24 @@ Partial Public NotInheritable Class MainForm2
         End If
         TotalChangeLabel.Text = StringTable.GetString(342391029) & CStr(Math.Round(totalChange, 2))
         TotalProfitLabel.Location = New Point(TotalHoldingLabel.Width + _totalDifferenceLabel.Width + TotalMarketValueLabel.Width + TotalChangeLabel.Width + 50, TotalProfitLabel.Location.Y)
-        If zsz < 0 Then
+        If totalProfit < 0 Then
             TotalProfitLabel.ForeColor = Color.Green
-        ElseIf zsz > 0 Then
+        ElseIf totalProfit > 0 Then
             TotalProfitLabel.ForeColor = Color.Red
         Else
             TotalProfitLabel.ForeColor = Color.Black
         End If
-        ' zsz stays zero when no fund took the page-newer branch, so the label is left blank
+        ' totalProfit stays zero when no fund took the page-newer branch, so the label is left blank
         ' instead of showing 0.
-        If zsz = 0 Then
+        If totalProfit = 0 Then
             TotalProfitLabel.Text = String.Empty
         Else
-            TotalProfitLabel.Text = StringTable.GetString(342391470) & CStr(Math.Round(zsz, 2))
+            TotalProfitLabel.Text = StringTable.GetString(342391470) & CStr(Math.Round(totalProfit, 2))
         End If
 
         ' Controls are re-enabled and _isPaused cleared only when the list holds one row per
         ' settings node.
-        If _holdingsList.Items.Count = _settingsNodes.Count Then
+        If _holdingsList.Items.Count = _holdingNodes.Count Then
             _holdingsDeleteButton.Enabled = True
             _holdingsStatusButton.Enabled = True
             _holdingsEditButton.Enabled = True

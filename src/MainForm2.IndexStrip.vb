@@ -1,10 +1,8 @@
 Partial Public NotInheritable Class MainForm2
 	Inherits Form
 
-	'Configurazione e documento XML delle impostazioni
-
 	'Lettura delle quotazioni e disposizione delle etichette
-	Private Sub ArrangeControls()
+	Private Sub UpdateIndexStrip()
 		Dim quote1(), quote2(), quote3(), quote4(), quote5() As String
 		Dim request1, request2, request3, request4, request5 As Object
 
@@ -174,18 +172,17 @@ Partial Public NotInheritable Class MainForm2
 		End Try
 	End Sub
 
-	'Caricamento del documento delle impostazioni
-	Public Sub LoadSettings()
+	Public Sub LoadHoldings()
 		' A new document replaces any earlier one on every call, even if loading then fails.
-		SettingsDocument = New System.Xml.XmlDocument()
+		HoldingsDocument = New System.Xml.XmlDocument()
 		Try
-			Dim arguments As Object() = New Object() {Config.SettingsFile}
+			Dim arguments As Object() = New Object() {Config.HoldingsPath}
 			' copyBack(0) reports whether the late-bound call wrote back to the by-reference
-			' argument; only then is the value copied into Config.SettingsFile.
+			' argument; only then is the value copied into Config.HoldingsPath.
 			Dim copyBack As Boolean() = New Boolean() {True}
-			NewLateBinding.LateCall(SettingsDocument, Nothing, StringTable.GetString(342391551), arguments, Nothing, Nothing, copyBack, True)
+			NewLateBinding.LateCall(HoldingsDocument, Nothing, StringTable.GetString(342391551), arguments, Nothing, Nothing, copyBack, True)
 			If copyBack(0) Then
-				Config.SettingsFile = arguments(0)
+				Config.HoldingsPath = arguments(0)
 			End If
 		Catch ex As Exception
 			' A load failure is only shown as a critical message. Execution continues with the new
@@ -193,15 +190,15 @@ Partial Public NotInheritable Class MainForm2
 			MsgBox(StringTable.GetString(342391434) & ex.Message, MsgBoxStyle.Critical, StringTable.GetString(342391453))
 		End Try
 		' This runs whether or not loading succeeded, so BuildFundRows must cope with an empty
-		' settings document.
+		' holdings document.
 		Me.Invoke(New MethodInvoker(AddressOf BuildFundRows))
 	End Sub
 
 	''' <summary>
-	''' Runs on _monitorThread and hands ArrangeControls to this form's thread, as WireEvents and
-	''' AttachHandler do.
+	''' Runs on _indexUpdateThread and hands UpdateIndexStrip to this form's thread, as InvokeRefreshIndexStrip and
+	''' InvokeRefreshQuotes do.
 	''' </summary>
-	Private Sub InvokeWorker()
-		Me.Invoke(New MethodInvoker(AddressOf ArrangeControls))
+	Private Sub InvokeUpdateIndexStrip()
+		Me.Invoke(New MethodInvoker(AddressOf UpdateIndexStrip))
 	End Sub
 End Class

@@ -45,7 +45,7 @@ Partial Public NotInheritable Class MainForm2
       ' Columns are rebuilt from default shares only when this comparison is non-zero. Otherwise
       ' the columns already present, including saved widths applied by LoadColumns, are left
       ' unchanged on resize.
-      If FormatText(StringTable.GetString(342392823), StringTable.GetString(342392705)) <> StringTable.GetString(342392724) Then
+      If ReadSetting(StringTable.GetString(342392823), StringTable.GetString(342392705)) <> StringTable.GetString(342392724) Then
 
          _holdingsList.Columns.Clear()
 
@@ -108,14 +108,14 @@ Partial Public NotInheritable Class MainForm2
 
       End If
 
-      _clientWidth = Me.Width
+      _layoutWidth = Me.Width
 
       ' This is the height change since the previous pass. For example, growing from 600 to 650
       ' gives 50, so the lists below become 50 taller and the controls beneath them move 50 down.
-      ' _itemProvider is expected to hold the height saved at the end of the previous pass.
-      Dim heightDelta As Object = Me.Height - _itemProvider
+      ' _layoutHeight is expected to hold the height saved at the end of the previous pass.
+      Dim heightDelta As Object = Me.Height - _layoutHeight
 
-      TabPanel.Height = CInt(TabPanel.Height + (Me.Height - _itemProvider))
+      TabPanel.Height = CInt(TabPanel.Height + (Me.Height - _layoutHeight))
 
       _holdingsPanel.Height = CInt(_holdingsPanel.Height + heightDelta)
 
@@ -171,7 +171,7 @@ Partial Public NotInheritable Class MainForm2
 
       ' This must stay the last step. The next call measures its height change against this value,
       ' so moving it above the delta would make every shift zero.
-      _itemProvider = Me.Height
+      _layoutHeight = Me.Height
 
    End Sub
 
@@ -198,7 +198,7 @@ Partial Public NotInheritable Class MainForm2
 
       _watchList.ShowItemToolTips = True
 
-      If FormatText(StringTable.GetString(342392823), StringTable.GetString(342392705)) <> StringTable.GetString(342392724) Then
+      If ReadSetting(StringTable.GetString(342392823), StringTable.GetString(342392705)) <> StringTable.GetString(342392724) Then
 
          _holdingsList.Columns.Add(StringTable.GetString(342392431), CInt(Math.Round((Me.Width - 55) * 0.052)), HorizontalAlignment.Left)
 
@@ -246,9 +246,9 @@ Partial Public NotInheritable Class MainForm2
 
          ' Each saved width belongs to the column added at the same position below. Since each
          ' index is read directly, c needs at least fourteen entries and cp at least seven.
-         Dim c() As String = FormatText(StringTable.GetString(342392823), StringTable.GetString(342392375)).Split(New Char() {","c})
+         Dim c() As String = ReadSetting(StringTable.GetString(342392823), StringTable.GetString(342392375)).Split(New Char() {","c})
 
-         Dim cp() As String = FormatText(StringTable.GetString(342392823), StringTable.GetString(342392275)).Split(New Char() {","c})
+         Dim cp() As String = ReadSetting(StringTable.GetString(342392823), StringTable.GetString(342392275)).Split(New Char() {","c})
 
          _holdingsList.Columns.Add(StringTable.GetString(342392431), CInt(c(0)), HorizontalAlignment.Left)
 
@@ -303,50 +303,50 @@ Partial Public NotInheritable Class MainForm2
    ''' </summary>
    Private Sub OnRefresh(sender As Object, e As EventArgs) Handles RefreshTimer.Tick
 
-      If _loadThread.IsAlive Then
-         _loadThread.Abort()
+      If _indexRefreshThread.IsAlive Then
+         _indexRefreshThread.Abort()
 
       End If
 
-      _loadThread = New Thread(AddressOf WireEvents)
+      _indexRefreshThread = New Thread(AddressOf InvokeRefreshIndexStrip)
 
-      _loadThread.Start()
+      _indexRefreshThread.Start()
 
-      If _loadThread2.IsAlive Then
-         _loadThread2.Abort()
+      If _quotesThread.IsAlive Then
+         _quotesThread.Abort()
 
       End If
 
-      _loadThread2 = New Thread(AddressOf AttachHandler)
+      _quotesThread = New Thread(AddressOf InvokeRefreshQuotes)
 
-      _loadThread2.Start()
+      _quotesThread.Start()
 
    End Sub
 
    ''' <summary>
-   ''' Uses the same restart pattern for the monitor thread, so each tick replaces an unfinished
-   ''' monitor run.
+   ''' Uses the same restart pattern for the index strip's update thread, so each tick replaces an
+   ''' unfinished update.
    ''' </summary>
-   Private Sub OnMonitorTick(sender As Object, e As EventArgs) Handles IndexTimer.Tick
+   Private Sub RefreshIndexStrip(sender As Object, e As EventArgs) Handles IndexTimer.Tick
 
-      If _monitorThread.IsAlive Then
-         _monitorThread.Abort()
+      If _indexUpdateThread.IsAlive Then
+         _indexUpdateThread.Abort()
 
       End If
 
-      _monitorThread = New Thread(AddressOf InvokeWorker)
+      _indexUpdateThread = New Thread(AddressOf InvokeUpdateIndexStrip)
 
-      _monitorThread.Start()
+      _indexUpdateThread.Start()
 
    End Sub
 
    ''' <summary>
-   ''' Runs on _loadThread. It passes OnMonitorTick through InvokeOnControl on this form instead of
-   ''' calling it directly from the worker.
+   ''' Runs on _indexRefreshThread. It passes RefreshIndexStrip to Invoke on this form instead of calling it
+   ''' directly from the worker.
    ''' </summary>
-   Private Sub WireEvents()
+   Private Sub InvokeRefreshIndexStrip()
 
-      Me.Invoke(New EventHandler(AddressOf OnMonitorTick), Me, EventArgs.Empty)
+      Me.Invoke(New EventHandler(AddressOf RefreshIndexStrip), Me, EventArgs.Empty)
 
    End Sub
 

@@ -109,21 +109,21 @@ Partial Public NotInheritable Class MainForm2
         _isClosing = False
     End Sub
 
-    Private Sub SecondaryList_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles _holdingsList.MouseDown
+    Private Sub HoldingsList_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles _holdingsList.MouseDown
         Dim menu As ContextMenuStrip
 
         menu = New ContextMenuStrip
         Dim menuItem As New ToolStripMenuItem
         If e.Button = MouseButtons.Right Then
-            menu.Items.Add(StringTable.GetString(342390787), Nothing, New EventHandler(AddressOf SecondaryMenu_Click)).Name = StringTable.GetString(342390798)
-            menu.Items.Add(StringTable.GetString(342390813), Nothing, New EventHandler(AddressOf SecondaryMenu_Click)).Name = StringTable.GetString(342390824)
-            menu.Items.Add(StringTable.GetString(342390971), Nothing, New EventHandler(AddressOf SecondaryMenu_Click)).Name = StringTable.GetString(342390858)
-            menu.Items.Add(StringTable.GetString(342390876), Nothing, New EventHandler(AddressOf SecondaryMenu_Click)).Name = StringTable.GetString(342390895)
+            menu.Items.Add(StringTable.GetString(342390787), Nothing, New EventHandler(AddressOf HoldingsMenu_Click)).Name = StringTable.GetString(342390798)
+            menu.Items.Add(StringTable.GetString(342390813), Nothing, New EventHandler(AddressOf HoldingsMenu_Click)).Name = StringTable.GetString(342390824)
+            menu.Items.Add(StringTable.GetString(342390971), Nothing, New EventHandler(AddressOf HoldingsMenu_Click)).Name = StringTable.GetString(342390858)
+            menu.Items.Add(StringTable.GetString(342390876), Nothing, New EventHandler(AddressOf HoldingsMenu_Click)).Name = StringTable.GetString(342390895)
             menu.Show(_holdingsList, e.Location)
         End If
     End Sub
 
-    Private Sub SecondaryMenu_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub HoldingsMenu_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim itemName As Object
 
         itemName = NewLateBinding.LateGet(sender, Nothing, StringTable.GetString(342390662), New Object() {}, Nothing, Nothing, Nothing)
@@ -132,11 +132,11 @@ Partial Public NotInheritable Class MainForm2
             My.Forms.QuoteOptions.Text = StringTable.GetString(342390735) & _holdingsList.FocusedItem.SubItems(1).Text
             My.Forms.QuoteOptions.FirstField.Text = _holdingsList.FocusedItem.SubItems(0).Text
             My.Forms.QuoteOptions.SecondField.Text = Mid(_holdingsList.FocusedItem.SubItems(8).Text, 1, 6)
-            My.Forms.QuoteOptions.oo = CDbl(_holdingsList.FocusedItem.SubItems(4).Text)
-            My.Forms.QuoteOptions.op = CDbl(_holdingsList.FocusedItem.SubItems(7).Text)
-            Mode = _holdingsList.SelectedIndices(0)
-            If Mode = 0 Then
-                Mode = 1
+            My.Forms.QuoteOptions.Cost = CDbl(_holdingsList.FocusedItem.SubItems(4).Text)
+            My.Forms.QuoteOptions.MarketValue = CDbl(_holdingsList.FocusedItem.SubItems(7).Text)
+            ScrollRow = _holdingsList.SelectedIndices(0)
+            If ScrollRow = 0 Then
+                ScrollRow = 1
             End If
             My.Forms.QuoteOptions.TopMost = True
             My.Forms.QuoteOptions.ShowDialog()
@@ -144,16 +144,16 @@ Partial Public NotInheritable Class MainForm2
         ElseIf itemName = StringTable.GetString(342390824) Then
             My.Forms.QuoteSlot.Text = StringTable.GetString(342390722) & _holdingsList.FocusedItem.SubItems(1).Text
             My.Forms.QuoteSlot.SlotField.Text = _holdingsList.FocusedItem.SubItems(0).Text
-            My.Forms.QuoteSlot.uq = CDbl(_holdingsList.FocusedItem.SubItems(3).Text)
-            Mode = _holdingsList.SelectedIndices(0)
-            If Mode = 0 Then
-                Mode = 1
+            My.Forms.QuoteSlot.Units = CDbl(_holdingsList.FocusedItem.SubItems(3).Text)
+            ScrollRow = _holdingsList.SelectedIndices(0)
+            If ScrollRow = 0 Then
+                ScrollRow = 1
             End If
             My.Forms.QuoteSlot.TopMost = True
             My.Forms.QuoteSlot.ShowDialog()
             Return
         ElseIf itemName = StringTable.GetString(342390858) Then
-            My.Forms.QuoteLabel.abz = Mid(_holdingsList.FocusedItem.SubItems(0).Text, 1, 6)
+            My.Forms.QuoteLabel.Code = Mid(_holdingsList.FocusedItem.SubItems(0).Text, 1, 6)
             My.Forms.QuoteLabel.Text = StringTable.GetString(342390744) & _holdingsList.FocusedItem.SubItems(1).Text
             My.Forms.QuoteLabel.TopMost = True
             My.Forms.QuoteLabel.ShowDialog()
@@ -166,20 +166,20 @@ Partial Public NotInheritable Class MainForm2
         End If
     End Sub
 
-    Private Sub QuoteList_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles _watchList.MouseDown
+    Private Sub WatchList_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles _watchList.MouseDown
         Dim menu As ContextMenuStrip
 
         menu = New ContextMenuStrip
         Dim menuItem As New ToolStripMenuItem
         If e.Button = MouseButtons.Right Then
-            menu.Items.Add(StringTable.GetString(342390669), Nothing, New EventHandler(AddressOf QuoteMenu_Click)).Name = StringTable.GetString(342390690)
-            menu.Items.Add(StringTable.GetString(342390971), Nothing, New EventHandler(AddressOf QuoteMenu_Click)).Name = StringTable.GetString(342390858)
-            menu.Items.Add(StringTable.GetString(342390876), Nothing, New EventHandler(AddressOf QuoteMenu_Click)).Name = StringTable.GetString(342390895)
+            menu.Items.Add(StringTable.GetString(342390669), Nothing, New EventHandler(AddressOf WatchListMenu_Click)).Name = StringTable.GetString(342390690)
+            menu.Items.Add(StringTable.GetString(342390971), Nothing, New EventHandler(AddressOf WatchListMenu_Click)).Name = StringTable.GetString(342390858)
+            menu.Items.Add(StringTable.GetString(342390876), Nothing, New EventHandler(AddressOf WatchListMenu_Click)).Name = StringTable.GetString(342390895)
             menu.Show(_watchList, e.Location)
         End If
     End Sub
 
-    Private Sub QuoteMenu_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub WatchListMenu_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim itemName As Object
 
         itemName = NewLateBinding.LateGet(sender, Nothing, StringTable.GetString(342390662), New Object() {}, Nothing, Nothing, Nothing)
@@ -194,7 +194,7 @@ Partial Public NotInheritable Class MainForm2
             My.Forms.QuoteDetail.ShowDialog()
             Return
         ElseIf itemName = StringTable.GetString(342390858) Then
-            My.Forms.QuoteLabel.abz = Mid(_watchList.FocusedItem.SubItems(0).Text, 1, 6)
+            My.Forms.QuoteLabel.Code = Mid(_watchList.FocusedItem.SubItems(0).Text, 1, 6)
             My.Forms.QuoteLabel.Text = StringTable.GetString(342390744) & _watchList.FocusedItem.SubItems(1).Text
             My.Forms.QuoteLabel.TopMost = True
             My.Forms.QuoteLabel.ShowDialog()

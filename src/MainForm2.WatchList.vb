@@ -6,19 +6,19 @@ Partial Public NotInheritable Class MainForm2
 
     ''' <summary>
     ''' Reuses an existing Document if one is already set. Load replaces its content with the file
-    ''' at Config.DataFilePath.
+    ''' at Config.WatchListPath.
     ''' </summary>
     Private Sub LoadDocument()
         Try
             If Document Is Nothing Then Document = New XmlDocument()
-            Document.Load(Config.DataFilePath)
+            Document.Load(Config.WatchListPath)
         Catch ex As Exception
             MsgBox("读取备份文件时出现问题：" & ex.Message, MsgBoxStyle.Critical, "警告")
             Me.Dispose()
             Return
         End Try
 
-        ' The list is filled through InvokeOnControl on this form rather than by a direct call.
+        ' The list is filled through Invoke on this form rather than by a direct call.
         Me.Invoke(New MethodInvoker(AddressOf PopulateList))
     End Sub
 
@@ -69,9 +69,9 @@ Partial Public NotInheritable Class MainForm2
         _watchList.Visible = True
 
         root = Document.DocumentElement
-        _itemNodes = root.ChildNodes
+        _watchListNodes = root.ChildNodes
 
-        For Each node In _itemNodes
+        For Each node In _watchListNodes
             ' New request and document objects are made for every node, so no response text
             ' carries over between rows.
             pageDoc = CreateObject(StringTable.GetString(342391336), String.Empty)
@@ -215,15 +215,15 @@ Partial Public NotInheritable Class MainForm2
             _watchList.Items(_watchList.Items.Count - 1).EnsureVisible()
         Next
 
-        ' Reveals the row at index Mode once, then resets Mode to -1 so it is not applied again.
+        ' Reveals the row at index ScrollRow once, then resets ScrollRow to -1 so it is not applied again.
         ' Both conditions are evaluated because And does not short-circuit.
-        If Mode > -1 And _watchList.Items.Count > Mode Then
-            _watchList.Items(Mode).EnsureVisible()
-            Mode = -1
+        If ScrollRow > -1 And _watchList.Items.Count > ScrollRow Then
+            _watchList.Items(ScrollRow).EnsureVisible()
+            ScrollRow = -1
         End If
 
         ' Leaves the controls disabled and the flag set if any node failed to add a row.
-        If _watchList.Items.Count <> _itemNodes.Count Then
+        If _watchList.Items.Count <> _watchListNodes.Count Then
             Return
         End If
 
@@ -235,9 +235,9 @@ Partial Public NotInheritable Class MainForm2
     End Sub
 
     ''' <summary>
-    ''' Passes RefreshQuotes to InvokeOnControl on this form.
+    ''' Passes RefreshQuotes to Invoke on this form.
     ''' </summary>
-    Private Sub AttachHandler()
+    Private Sub InvokeRefreshQuotes()
         Me.Invoke(New MethodInvoker(AddressOf RefreshQuotes))
     End Sub
 End Class

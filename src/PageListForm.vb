@@ -29,13 +29,13 @@ Public Class PageListForm
     Private Sub set_fonts()
 
         If My.Forms.MainForm2._scaleFactor <= 1 Then
-            Me.Font = New Font("Arial", My.Forms.MainForm2.RefreshInterval)
+            Me.Font = New Font("Arial", My.Forms.MainForm2.BaseFontSize)
             Exit Sub
         End If
 
-        ' A scale factor of 1.5 with an interval of 10 gives 10 / 1.2, about 8.3 points. The
+        ' A scale factor of 1.5 with a base font size of 10 gives 10 / 1.2, about 8.3 points. The
         ' divisor is always above 0.7 here.
-        Me.Font = New Font("Arial", My.Forms.MainForm2.RefreshInterval / (My.Forms.MainForm2._scaleFactor - 0.3))
+        Me.Font = New Font("Arial", My.Forms.MainForm2.BaseFontSize / (My.Forms.MainForm2._scaleFactor - 0.3))
 
     End Sub
 

@@ -1,9 +1,9 @@
 ''' <summary>
-''' The menu dialog of both lists that MainForm2 opens for one fund, whose code it hands in as abz.
+''' The menu dialog of both lists that MainForm2 opens for one fund, whose code it hands in.
 ''' </summary>
 Public Class QuoteLabel
     Inherits PlainDialog
 
-    Public abz As String
+    Public Code As String
 
 End Class

@@ -12,14 +12,14 @@ Public Class SettingsForm
     End Sub
     Private Sub CambiarTamanioLetra()
         If MainForm2._scaleFactor <= 1 Then
-            Me.Font = New Font("Open Sans", MainForm2.RefreshInterval)
+            Me.Font = New Font("Open Sans", MainForm2.BaseFontSize)
             ' Reads Me.Font.Size, so the form font must be set first.
             NumericInput.Font = New Font("Open Sans", Me.Font.Size)
             ValueTextBox.Font = New Font("Open Sans", Me.Font.Size)
         Else
-            ' Divisors stay above 0.7 since this branch needs a factor over 1. Example: interval
-            ' 12, factor 1.5 gives 10 pt, inputs 10/1.1 ≈ 9.1 pt.
-            Me.Font = New Font("Open Sans", (MainForm2.RefreshInterval / (MainForm2._scaleFactor - 0.3)))
+            ' Divisors stay above 0.7 since this branch needs a factor over 1. Example: base font
+            ' size 12, factor 1.5 gives 10 pt, inputs 10/1.1 ≈ 9.1 pt.
+            Me.Font = New Font("Open Sans", (MainForm2.BaseFontSize / (MainForm2._scaleFactor - 0.3)))
             NumericInput.Font = New Font("Open Sans", Me.Font.Size / (MainForm2._scaleFactor - 0.4))
             ValueTextBox.Font = New Font("Open Sans", Me.Font.Size / (MainForm2._scaleFactor - 0.4))
         End If
@@ -54,7 +54,7 @@ Public Class SettingsForm
                 End If
             End If
         Next
-        MainForm2.Document.Save(MainForm2.Config.XmlPath)
+        MainForm2.Document.Save(MainForm2.Config.WatchListPath)
         MainForm2.btnRefresh.PerformClick()
         Me.Close()
     End Sub

@@ -16,7 +16,7 @@ Public Class DialogTests
 
     <Fact>
     Public Sub PageListHeadersFollowTheRowOrder()
-        My.MyProject.Forms.MainForm2.RefreshInterval = 10
+        My.MyProject.Forms.MainForm2.BaseFontSize = 10
         Using pages As New PageListForm()
             Try
                 GetType(PageListForm).GetMethod("Me_Load", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(pages, {pages, EventArgs.Empty})

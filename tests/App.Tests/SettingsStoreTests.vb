@@ -3,8 +3,8 @@ Imports System.Reflection
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' The settings store that every setting of MainForm2 rests on: its own ResolveValue writes a key
-''' and FormatText reads it, both through TextParser, in the INI file the program names.
+''' The settings store that every setting of MainForm2 rests on: its own WriteSetting writes a key
+''' and ReadSetting reads it, both through TextParser, in the INI file the program names.
 ''' </summary>
 Public Class SettingsStoreTests
 
@@ -24,9 +24,9 @@ Public Class SettingsStoreTests
     Public Sub MissingFileAndMissingKeyReadAsEmpty()
         File.Delete(SettingsPath)
         Using form As New MainForm2()
-            Assert.Equal("", Run(form, "FormatText", Section, "342392766"))
-            Run(form, "ResolveValue", Section, "342392592", "True")
-            Assert.Equal("", Run(form, "FormatText", Section, "342392766"))
+            Assert.Equal("", Run(form, "ReadSetting", Section, "342392766"))
+            Run(form, "WriteSetting", Section, "342392592", "True")
+            Assert.Equal("", Run(form, "ReadSetting", Section, "342392766"))
         End Using
     End Sub
 
@@ -34,12 +34,12 @@ Public Class SettingsStoreTests
     Public Sub WrittenValueIsReadBackAndOverwrittenAlone()
         File.Delete(SettingsPath)
         Using form As New MainForm2()
-            Run(form, "ResolveValue", Section, "342392766", "12")
-            Run(form, "ResolveValue", Section, "342392592", "True")
-            Assert.Equal("12", Run(form, "FormatText", Section, "342392766"))
-            Run(form, "ResolveValue", Section, "342392766", "9")
-            Assert.Equal("9", Run(form, "FormatText", Section, "342392766"))
-            Assert.Equal("True", Run(form, "FormatText", Section, "342392592"))
+            Run(form, "WriteSetting", Section, "342392766", "12")
+            Run(form, "WriteSetting", Section, "342392592", "True")
+            Assert.Equal("12", Run(form, "ReadSetting", Section, "342392766"))
+            Run(form, "WriteSetting", Section, "342392766", "9")
+            Assert.Equal("9", Run(form, "ReadSetting", Section, "342392766"))
+            Assert.Equal("True", Run(form, "ReadSetting", Section, "342392592"))
         End Using
     End Sub
 
@@ -47,10 +47,10 @@ Public Class SettingsStoreTests
     Public Sub KeyIsReadOnlyFromItsOwnSection()
         File.WriteAllLines(SettingsPath, {"[other]", "342392766=30", "[" & Section & "]", "342392592=False"})
         Using form As New MainForm2()
-            Assert.Equal("", Run(form, "FormatText", Section, "342392766"))
-            Run(form, "ResolveValue", Section, "342392766", "11")
-            Assert.Equal("11", Run(form, "FormatText", Section, "342392766"))
-            Assert.Equal("30", Run(form, "FormatText", "other", "342392766"))
+            Assert.Equal("", Run(form, "ReadSetting", Section, "342392766"))
+            Run(form, "WriteSetting", Section, "342392766", "11")
+            Assert.Equal("11", Run(form, "ReadSetting", Section, "342392766"))
+            Assert.Equal("30", Run(form, "ReadSetting", "other", "342392766"))
         End Using
     End Sub
 

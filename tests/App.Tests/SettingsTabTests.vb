@@ -1,6 +1,6 @@
 ''' <summary>
 ''' The settings tab: a click on a check box writes its keys through the handler wired to it, and
-''' FormatText reads them back.
+''' ReadSetting reads them back.
 ''' </summary>
 Public Class SettingsTabTests
 
@@ -10,11 +10,11 @@ Public Class SettingsTabTests
         Using form As New MainForm2()
             form.Location = New Drawing.Point(120, 45)
             SettingsStoreTests.Click(form.AlwaysOnTopCheck)
-            Assert.Equal("True", SettingsStoreTests.Run(form, "FormatText", SettingsStoreTests.Section, "342392592"))
+            Assert.Equal("True", SettingsStoreTests.Run(form, "ReadSetting", SettingsStoreTests.Section, "342392592"))
             Assert.True(form.TopMost)
             SettingsStoreTests.Click(form.RememberPositionCheck)
-            Assert.Equal("True", SettingsStoreTests.Run(form, "FormatText", SettingsStoreTests.Section, "342392694"))
-            Assert.Equal("120342392181" & "45", SettingsStoreTests.Run(form, "FormatText", SettingsStoreTests.Section, "342392679"))
+            Assert.Equal("True", SettingsStoreTests.Run(form, "ReadSetting", SettingsStoreTests.Section, "342392694"))
+            Assert.Equal("120342392181" & "45", SettingsStoreTests.Run(form, "ReadSetting", SettingsStoreTests.Section, "342392679"))
         End Using
     End Sub
 

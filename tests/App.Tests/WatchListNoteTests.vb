@@ -11,7 +11,7 @@ Public Class WatchListNoteTests
     Public Sub OkSavesTheWatchListToTheFileItIsLoadedFrom()
         Dim main As MainForm2 = My.MyProject.Forms.MainForm2
         Dim file As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString() & ".xml")
-        main.Config.XmlPath = file
+        main.Config.WatchListPath = file
         main.Document = New XmlDocument()
         main.Document.LoadXml("<appControl />")
         Using dialog As New SettingsForm()
@@ -19,7 +19,6 @@ Public Class WatchListNoteTests
             dialog.ValueTextBox.Text = "watch"
             SettingsStoreTests.Click(dialog.OkButton)
         End Using
-        Assert.Equal(file, main.Config.DataFilePath)
         Dim saved As New XmlDocument()
         saved.Load(file)
         Assert.Equal("appControl", saved.DocumentElement.Name)
