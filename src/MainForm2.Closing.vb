@@ -11,8 +11,8 @@ Partial Public NotInheritable Class MainForm2
         Dim itemWidths As String
 
         If ReadSetting(StringTable.GetString(342392823), StringTable.GetString(342392694)) = StringTable.GetString(342392724) Then
-            WriteSetting(StringTable.GetString(342392823), StringTable.GetString(342392679), (CStr(Me.Location.X) & StringTable.GetString(342392181) & CStr(Me.Location.Y)))
-            WriteSetting(StringTable.GetString(342392823), StringTable.GetString(342392581), (CStr(Me.Size.Width) & StringTable.GetString(342392181) & CStr(Me.Size.Height)))
+            WriteSetting(StringTable.GetString(342392823), StringTable.GetString(342392679), CStr(Me.Location.X) & StringTable.GetString(342392181) & CStr(Me.Location.Y))
+            WriteSetting(StringTable.GetString(342392823), StringTable.GetString(342392581), CStr(Me.Size.Width) & StringTable.GetString(342392181) & CStr(Me.Size.Height))
         End If
 
         ' Position and size are saved before this check, so turning off only this setting still

@@ -181,8 +181,8 @@ Partial Public NotInheritable Class MainForm2
             WriteSetting(StringTable.GetString(342392823), StringTable.GetString(342392694), CStr(RememberPositionCheck.Checked))
             ' Both values are stored as the two numbers joined by the separator; X=100, Y=50 gives
             ' 100, the separator, then 50.
-            WriteSetting(StringTable.GetString(342392823), StringTable.GetString(342392679), (CStr(Me.Location.X) & StringTable.GetString(342392181) & CStr(Me.Location.Y)))
-            WriteSetting(StringTable.GetString(342392823), StringTable.GetString(342392581), (CStr(Me.Size.Width) & StringTable.GetString(342392181) & CStr(Me.Size.Height)))
+            WriteSetting(StringTable.GetString(342392823), StringTable.GetString(342392679), CStr(Me.Location.X) & StringTable.GetString(342392181) & CStr(Me.Location.Y))
+            WriteSetting(StringTable.GetString(342392823), StringTable.GetString(342392581), CStr(Me.Size.Width) & StringTable.GetString(342392181) & CStr(Me.Size.Height))
         Catch ex As Exception
             MsgBox(StringTable.GetString(342389956) & ex.Message, MsgBoxStyle.Critical, StringTable.GetString(342391453))
         End Try

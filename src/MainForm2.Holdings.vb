@@ -63,7 +63,7 @@ Partial Public NotInheritable Class MainForm2
             htmlDoc = CreateObject(StringTable.GetString(342391336), String.Empty)
             historyRequest = CreateObject(StringTable.GetString(342391085), String.Empty)
             NewLateBinding.LateSet(htmlDoc, Nothing, StringTable.GetString(342391832), New Object() {StringTable.GetString(342391849)}, Nothing, Nothing)
-            NewLateBinding.LateCall(historyRequest, Nothing, StringTable.GetString(342392189), New Object() {StringTable.GetString(342392072), (StringTable.GetString(342391253) & Mid(fundNode.Attributes.GetNamedItem(StringTable.GetString(342391290)).Value, 1, 6) & StringTable.GetString(342391173)), True}, Nothing, Nothing, Nothing, True)
+            NewLateBinding.LateCall(historyRequest, Nothing, StringTable.GetString(342392189), New Object() {StringTable.GetString(342392072), StringTable.GetString(342391253) & Mid(fundNode.Attributes.GetNamedItem(StringTable.GetString(342391290)).Value, 1, 6) & StringTable.GetString(342391173), True}, Nothing, Nothing, Nothing, True)
             NewLateBinding.LateCall(historyRequest, Nothing, StringTable.GetString(342391947), New Object(0) {}, Nothing, Nothing, Nothing, True)
             ' Spins until the request reports state 4, pumping messages so the form keeps
             ' painting. There is no timeout or retry limit: only state 4 ends the loop, and the
@@ -87,7 +87,7 @@ Partial Public NotInheritable Class MainForm2
             quoteRequest = CreateObject(StringTable.GetString(342391085), String.Empty)
             ' Only the first six characters of the code attribute go into both request addresses.
             ' The row itself shows the full attribute.
-            NewLateBinding.LateCall(quoteRequest, Nothing, StringTable.GetString(342392189), New Object() {StringTable.GetString(342392072), (StringTable.GetString(342391109) & Mid(fundNode.Attributes.GetNamedItem(StringTable.GetString(342391290)).Value, 1, 6) & StringTable.GetString(342391148)), True}, Nothing, Nothing, Nothing, True)
+            NewLateBinding.LateCall(quoteRequest, Nothing, StringTable.GetString(342392189), New Object() {StringTable.GetString(342392072), StringTable.GetString(342391109) & Mid(fundNode.Attributes.GetNamedItem(StringTable.GetString(342391290)).Value, 1, 6) & StringTable.GetString(342391148), True}, Nothing, Nothing, Nothing, True)
             NewLateBinding.LateCall(quoteRequest, Nothing, StringTable.GetString(342391947), New Object(0) {}, Nothing, Nothing, Nothing, True)
             While NewLateBinding.LateGet(quoteRequest, Nothing, StringTable.GetString(342392302), New Object() {}, Nothing, Nothing, Nothing) <> 4
                 Application.DoEvents()
@@ -128,11 +128,11 @@ Partial Public NotInheritable Class MainForm2
                 ' prefix that later decides red colouring.
                 If estimate.gszzl Like StringTable.GetString(342391328) Then
                     estimateColumns.Add(estimate.gsz)
-                    estimateColumns.Add((estimate.gszzl & StringTable.GetString(342392239)))
+                    estimateColumns.Add(estimate.gszzl & StringTable.GetString(342392239))
                     estimateColumns.Add(estimate.gztime)
                 Else
                     estimateColumns.Add(estimate.gsz)
-                    estimateColumns.Add((StringTable.GetString(342391939) & estimate.gszzl & StringTable.GetString(342392239)))
+                    estimateColumns.Add(StringTable.GetString(342391939) & estimate.gszzl & StringTable.GetString(342392239))
                     estimateColumns.Add(estimate.gztime)
                 End If
             End If

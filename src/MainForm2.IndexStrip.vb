@@ -15,7 +15,7 @@ Partial Public NotInheritable Class MainForm2
 		' There is no limit on this wait: it loops until the read value equals 4, and
 		' ProcessMessages keeps the window handling input meanwhile, so other handlers can run
 		' before this method goes on.
-		Do While (NewLateBinding.LateGet(request1, Nothing, StringTable.GetString(342392302), New Object() {}, Nothing, Nothing, Nothing) <> 4)
+		Do While NewLateBinding.LateGet(request1, Nothing, StringTable.GetString(342392302), New Object() {}, Nothing, Nothing, Nothing) <> 4
 			Application.DoEvents()
 		Loop
 		Try
@@ -53,7 +53,7 @@ Partial Public NotInheritable Class MainForm2
 		NewLateBinding.LateSet(helper2, Nothing, StringTable.GetString(342391832), New Object() {StringTable.GetString(342391849)}, Nothing, Nothing)
 		NewLateBinding.LateCall(request2, Nothing, StringTable.GetString(342392189), New Object() {StringTable.GetString(342392072), StringTable.GetString(342391728), True}, Nothing, Nothing, Nothing, True)
 		NewLateBinding.LateCall(request2, Nothing, StringTable.GetString(342391947), New Object(0) {}, Nothing, Nothing, Nothing, True)
-		Do While (NewLateBinding.LateGet(request2, Nothing, StringTable.GetString(342392302), New Object() {}, Nothing, Nothing, Nothing) <> 4)
+		Do While NewLateBinding.LateGet(request2, Nothing, StringTable.GetString(342392302), New Object() {}, Nothing, Nothing, Nothing) <> 4
 			Application.DoEvents()
 		Loop
 		Try
@@ -85,7 +85,7 @@ Partial Public NotInheritable Class MainForm2
 		NewLateBinding.LateSet(helper3, Nothing, StringTable.GetString(342391832), New Object() {StringTable.GetString(342391849)}, Nothing, Nothing)
 		NewLateBinding.LateCall(request3, Nothing, StringTable.GetString(342392189), New Object() {StringTable.GetString(342392072), StringTable.GetString(342391764), True}, Nothing, Nothing, Nothing, True)
 		NewLateBinding.LateCall(request3, Nothing, StringTable.GetString(342391947), New Object(0) {}, Nothing, Nothing, Nothing, True)
-		Do While (NewLateBinding.LateGet(request3, Nothing, StringTable.GetString(342392302), New Object() {}, Nothing, Nothing, Nothing) <> 4)
+		Do While NewLateBinding.LateGet(request3, Nothing, StringTable.GetString(342392302), New Object() {}, Nothing, Nothing, Nothing) <> 4
 			Application.DoEvents()
 		Loop
 		Try
@@ -116,7 +116,7 @@ Partial Public NotInheritable Class MainForm2
 		NewLateBinding.LateSet(helper4, Nothing, StringTable.GetString(342391832), New Object() {StringTable.GetString(342391849)}, Nothing, Nothing)
 		NewLateBinding.LateCall(request4, Nothing, StringTable.GetString(342392189), New Object() {StringTable.GetString(342392072), StringTable.GetString(342392086), True}, Nothing, Nothing, Nothing, True)
 		NewLateBinding.LateCall(request4, Nothing, StringTable.GetString(342391947), New Object(0) {}, Nothing, Nothing, Nothing, True)
-		Do While (NewLateBinding.LateGet(request4, Nothing, StringTable.GetString(342392302), New Object() {}, Nothing, Nothing, Nothing) <> 4)
+		Do While NewLateBinding.LateGet(request4, Nothing, StringTable.GetString(342392302), New Object() {}, Nothing, Nothing, Nothing) <> 4
 			Application.DoEvents()
 		Loop
 		Try
@@ -147,7 +147,7 @@ Partial Public NotInheritable Class MainForm2
 		NewLateBinding.LateSet(helper5, Nothing, StringTable.GetString(342391832), New Object() {StringTable.GetString(342391849)}, Nothing, Nothing)
 		NewLateBinding.LateCall(request5, Nothing, StringTable.GetString(342392189), New Object() {StringTable.GetString(342392072), StringTable.GetString(342391958), True}, Nothing, Nothing, Nothing, True)
 		NewLateBinding.LateCall(request5, Nothing, StringTable.GetString(342391947), New Object(0) {}, Nothing, Nothing, Nothing, True)
-		Do While (NewLateBinding.LateGet(request5, Nothing, StringTable.GetString(342392302), New Object() {}, Nothing, Nothing, Nothing) <> 4)
+		Do While NewLateBinding.LateGet(request5, Nothing, StringTable.GetString(342392302), New Object() {}, Nothing, Nothing, Nothing) <> 4
 			Application.DoEvents()
 		Loop
 		Try

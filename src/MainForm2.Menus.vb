@@ -24,9 +24,9 @@ Partial Public NotInheritable Class MainForm2
             scriptEngine = CreateObject(StringTable.GetString(342391336), String.Empty)
             scriptRequest = CreateObject(StringTable.GetString(342391085), String.Empty)
             NewLateBinding.LateSet(scriptEngine, Nothing, StringTable.GetString(342391832), New Object() {StringTable.GetString(342391849)}, Nothing, Nothing)
-            NewLateBinding.LateCall(scriptRequest, Nothing, StringTable.GetString(342392189), New Object() {StringTable.GetString(342392072), (StringTable.GetString(342391253) & Mid(_watchList.Items(index).SubItems(0).Text, 1, 6) & StringTable.GetString(342391173)), True}, Nothing, Nothing, Nothing, True)
+            NewLateBinding.LateCall(scriptRequest, Nothing, StringTable.GetString(342392189), New Object() {StringTable.GetString(342392072), StringTable.GetString(342391253) & Mid(_watchList.Items(index).SubItems(0).Text, 1, 6) & StringTable.GetString(342391173), True}, Nothing, Nothing, Nothing, True)
             NewLateBinding.LateCall(scriptRequest, Nothing, StringTable.GetString(342391947), New Object(0) {}, Nothing, Nothing, Nothing, True)
-            Do While (NewLateBinding.LateGet(scriptRequest, Nothing, StringTable.GetString(342392302), New Object() {}, Nothing, Nothing, Nothing) <> 4)
+            Do While NewLateBinding.LateGet(scriptRequest, Nothing, StringTable.GetString(342392302), New Object() {}, Nothing, Nothing, Nothing) <> 4
                 Application.DoEvents()
             Loop
             scriptText = NewLateBinding.LateGet(scriptRequest, Nothing, StringTable.GetString(342392247), New Object() {}, Nothing, Nothing, Nothing)
@@ -42,9 +42,9 @@ Partial Public NotInheritable Class MainForm2
             End If
 
             quoteRequest = CreateObject(StringTable.GetString(342391085), String.Empty)
-            NewLateBinding.LateCall(quoteRequest, Nothing, StringTable.GetString(342392189), New Object() {StringTable.GetString(342392072), (StringTable.GetString(342391109) & Mid(_watchList.Items(index).SubItems(0).Text, 1, 6) & StringTable.GetString(342391148)), True}, Nothing, Nothing, Nothing, True)
+            NewLateBinding.LateCall(quoteRequest, Nothing, StringTable.GetString(342392189), New Object() {StringTable.GetString(342392072), StringTable.GetString(342391109) & Mid(_watchList.Items(index).SubItems(0).Text, 1, 6) & StringTable.GetString(342391148), True}, Nothing, Nothing, Nothing, True)
             NewLateBinding.LateCall(quoteRequest, Nothing, StringTable.GetString(342391947), New Object(0) {}, Nothing, Nothing, Nothing, True)
-            Do While (NewLateBinding.LateGet(quoteRequest, Nothing, StringTable.GetString(342392302), New Object() {}, Nothing, Nothing, Nothing) <> 4)
+            Do While NewLateBinding.LateGet(quoteRequest, Nothing, StringTable.GetString(342392302), New Object() {}, Nothing, Nothing, Nothing) <> 4
                 Application.DoEvents()
             Loop
             responseText = NewLateBinding.LateGet(quoteRequest, Nothing, StringTable.GetString(342392247), New Object() {}, Nothing, Nothing, Nothing).ToString()
@@ -62,11 +62,11 @@ Partial Public NotInheritable Class MainForm2
                 quote = serializer.Deserialize(Of FundQuote)(responseText)
                 If quote.gszzl Like StringTable.GetString(342391328) Then
                     values.Add(quote.gsz)
-                    values.Add((quote.gszzl & StringTable.GetString(342392239)))
+                    values.Add(quote.gszzl & StringTable.GetString(342392239))
                     values.Add(quote.gztime)
                 Else
                     values.Add(quote.gsz)
-                    values.Add((StringTable.GetString(342391939) & quote.gszzl & StringTable.GetString(342392239)))
+                    values.Add(StringTable.GetString(342391939) & quote.gszzl & StringTable.GetString(342392239))
                     values.Add(quote.gztime)
                 End If
             Else
@@ -113,7 +113,6 @@ Partial Public NotInheritable Class MainForm2
         Dim menu As ContextMenuStrip
 
         menu = New ContextMenuStrip
-        Dim menuItem As New ToolStripMenuItem
         If e.Button = MouseButtons.Right Then
             menu.Items.Add(StringTable.GetString(342390787), Nothing, New EventHandler(AddressOf HoldingsMenu_Click)).Name = StringTable.GetString(342390798)
             menu.Items.Add(StringTable.GetString(342390813), Nothing, New EventHandler(AddressOf HoldingsMenu_Click)).Name = StringTable.GetString(342390824)
@@ -170,7 +169,6 @@ Partial Public NotInheritable Class MainForm2
         Dim menu As ContextMenuStrip
 
         menu = New ContextMenuStrip
-        Dim menuItem As New ToolStripMenuItem
         If e.Button = MouseButtons.Right Then
             menu.Items.Add(StringTable.GetString(342390669), Nothing, New EventHandler(AddressOf WatchListMenu_Click)).Name = StringTable.GetString(342390690)
             menu.Items.Add(StringTable.GetString(342390971), Nothing, New EventHandler(AddressOf WatchListMenu_Click)).Name = StringTable.GetString(342390858)

@@ -79,7 +79,7 @@ Partial Public NotInheritable Class MainForm2
             NewLateBinding.LateSet(pageDoc, Nothing, StringTable.GetString(342391832), New Object() {StringTable.GetString(342391849)}, Nothing, Nothing)
             ' Only the first six characters of the attribute are put into the address. The quote
             ' request below uses the same six.
-            NewLateBinding.LateCall(pageRequest, Nothing, StringTable.GetString(342392189), New Object() {StringTable.GetString(342392072), (StringTable.GetString(342391253) & Mid(node.Attributes.GetNamedItem(StringTable.GetString(342391290)).Value, 1, 6) & StringTable.GetString(342391173)), True}, Nothing, Nothing, Nothing, True)
+            NewLateBinding.LateCall(pageRequest, Nothing, StringTable.GetString(342392189), New Object() {StringTable.GetString(342392072), StringTable.GetString(342391253) & Mid(node.Attributes.GetNamedItem(StringTable.GetString(342391290)).Value, 1, 6) & StringTable.GetString(342391173), True}, Nothing, Nothing, Nothing, True)
             NewLateBinding.LateCall(pageRequest, Nothing, StringTable.GetString(342391947), New Object(0) {}, Nothing, Nothing, Nothing, True)
             ' Polls until the state value reaches 4. ProcessMessages keeps the window responding
             ' meanwhile. The wait has no timeout, so a request that never reaches 4 stalls the
@@ -101,7 +101,7 @@ Partial Public NotInheritable Class MainForm2
             End If
 
             quoteRequest = CreateObject(StringTable.GetString(342391085), String.Empty)
-            NewLateBinding.LateCall(quoteRequest, Nothing, StringTable.GetString(342392189), New Object() {StringTable.GetString(342392072), (StringTable.GetString(342391109) & Mid(node.Attributes.GetNamedItem(StringTable.GetString(342391290)).Value, 1, 6) & StringTable.GetString(342391148)), True}, Nothing, Nothing, Nothing, True)
+            NewLateBinding.LateCall(quoteRequest, Nothing, StringTable.GetString(342392189), New Object() {StringTable.GetString(342392072), StringTable.GetString(342391109) & Mid(node.Attributes.GetNamedItem(StringTable.GetString(342391290)).Value, 1, 6) & StringTable.GetString(342391148), True}, Nothing, Nothing, Nothing, True)
             NewLateBinding.LateCall(quoteRequest, Nothing, StringTable.GetString(342391947), New Object(0) {}, Nothing, Nothing, Nothing, True)
             Do While NewLateBinding.LateGet(quoteRequest, Nothing, StringTable.GetString(342392302), New Object() {}, Nothing, Nothing, Nothing) <> 4
                 Application.DoEvents()
@@ -141,7 +141,7 @@ Partial Public NotInheritable Class MainForm2
                     values.Add(quote.gsz)
                     ' Prefix and suffix are added only when the text does not match the pattern
                     ' checked above.
-                    values.Add((StringTable.GetString(342391939) & quote.gszzl & StringTable.GetString(342392239)))
+                    values.Add(StringTable.GetString(342391939) & quote.gszzl & StringTable.GetString(342392239))
                     values.Add(quote.gztime)
                 End If
             Else
