@@ -28,7 +28,7 @@ Partial Public NotInheritable Class MainForm2
 
         ' Controls stay disabled while the list is rebuilt, so no other action runs against a
         ' half-filled list.
-        _isPaused = True
+        _holdingsLoading = True
         _holdingsDeleteButton.Enabled = False
         _holdingsStatusButton.Enabled = False
         _holdingsEditButton.Enabled = False
@@ -340,14 +340,14 @@ Partial Public NotInheritable Class MainForm2
             TotalProfitLabel.Text = StringTable.GetString(342391470) & CStr(Math.Round(totalProfit, 2))
         End If
 
-        ' Controls are re-enabled and _isPaused cleared only when the list holds one row per
+        ' Controls are re-enabled and _holdingsLoading cleared only when the list holds one row per
         ' settings node.
         If _holdingsList.Items.Count = _holdingNodes.Count Then
             _holdingsDeleteButton.Enabled = True
             _holdingsStatusButton.Enabled = True
             _holdingsEditButton.Enabled = True
             _holdingsRefreshButton.Enabled = True
-            _isPaused = False
+            _holdingsLoading = False
         End If
 
     End Sub

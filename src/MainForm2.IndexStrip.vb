@@ -13,8 +13,8 @@ Partial Public NotInheritable Class MainForm2
 		NewLateBinding.LateCall(request1, Nothing, StringTable.GetString(342392189), New Object() {StringTable.GetString(342392072), StringTable.GetString(342391564), True}, Nothing, Nothing, Nothing, True)
 		NewLateBinding.LateCall(request1, Nothing, StringTable.GetString(342391947), New Object(0) {}, Nothing, Nothing, Nothing, True)
 		' There is no limit on this wait: it loops until the read value equals 4, and
-		' ProcessMessages keeps the window handling input meanwhile, so other handlers can run
-		' before this method goes on.
+		' Application.DoEvents keeps the window handling input meanwhile, so other handlers can
+		' run before this method goes on.
 		Do While NewLateBinding.LateGet(request1, Nothing, StringTable.GetString(342392302), New Object() {}, Nothing, Nothing, Nothing) <> 4
 			Application.DoEvents()
 		Loop

@@ -123,8 +123,8 @@ Partial Public NotInheritable Class MainForm2
 
       _holdingsList.Height = CInt(_holdingsList.Height + heightDelta)
 
-      ' SetLocation keeps the current X, so the Left values set at the top of this method survive
-      ' for the row controls. Only Y moves, by heightDelta.
+      ' Each new Location keeps the current X, so the Left values set at the top of this method
+      ' survive for the row controls. Only Y moves, by heightDelta.
       TotalHoldingLabel.Location = New Point(TotalHoldingLabel.Location.X, CInt(TotalHoldingLabel.Location.Y + heightDelta))
 
       _totalDifferenceLabel.Location = New Point(_totalDifferenceLabel.Location.X, CInt(_totalDifferenceLabel.Location.Y + heightDelta))

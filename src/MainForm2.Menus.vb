@@ -18,7 +18,7 @@ Partial Public NotInheritable Class MainForm2
         Dim callArgs As Object()
         Dim copyBack As Boolean()
 
-        _isClosing = True
+        _watchListLoading = True
         lastIndex = _watchList.Items.Count - 1
         For index = 0 To lastIndex
             scriptEngine = CreateObject(StringTable.GetString(342391336), String.Empty)
@@ -106,7 +106,7 @@ Partial Public NotInheritable Class MainForm2
             _watchList.Items(index).SubItems(4).Text = values(1)
             _watchList.Items(index).SubItems(5).Text = values(2)
         Next
-        _isClosing = False
+        _watchListLoading = False
     End Sub
 
     Private Sub HoldingsList_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles _holdingsList.MouseDown

@@ -47,7 +47,7 @@ Partial Public NotInheritable Class MainForm2
 
         ' The flag stays True and the four controls stay disabled until every node has produced a
         ' row. See the count check at the end.
-        _isClosing = True
+        _watchListLoading = True
         _watchEntryButton.Enabled = False
         _watchStatusButton.Enabled = False
         _watchEditButton.Enabled = False
@@ -81,9 +81,9 @@ Partial Public NotInheritable Class MainForm2
             ' request below uses the same six.
             NewLateBinding.LateCall(pageRequest, Nothing, StringTable.GetString(342392189), New Object() {StringTable.GetString(342392072), StringTable.GetString(342391253) & Mid(node.Attributes.GetNamedItem(StringTable.GetString(342391290)).Value, 1, 6) & StringTable.GetString(342391173), True}, Nothing, Nothing, Nothing, True)
             NewLateBinding.LateCall(pageRequest, Nothing, StringTable.GetString(342391947), New Object(0) {}, Nothing, Nothing, Nothing, True)
-            ' Polls until the state value reaches 4. ProcessMessages keeps the window responding
-            ' meanwhile. The wait has no timeout, so a request that never reaches 4 stalls the
-            ' loop.
+            ' Polls until the state value reaches 4. Application.DoEvents keeps the window
+            ' responding meanwhile. The wait has no timeout, so a request that never reaches 4
+            ' stalls the loop.
             Do While NewLateBinding.LateGet(pageRequest, Nothing, StringTable.GetString(342392302), New Object() {}, Nothing, Nothing, Nothing) <> 4
                 Application.DoEvents()
             Loop
@@ -215,7 +215,8 @@ Partial Public NotInheritable Class MainForm2
             _watchList.Items(_watchList.Items.Count - 1).EnsureVisible()
         Next
 
-        ' Reveals the row at index ScrollRow once, then resets ScrollRow to -1 so it is not applied again.
+        ' Reveals the row at index ScrollRow once, then resets ScrollRow to -1 so it is not applied
+        ' again.
         ' Both conditions are evaluated because And does not short-circuit.
         If ScrollRow > -1 And _watchList.Items.Count > ScrollRow Then
             _watchList.Items(ScrollRow).EnsureVisible()
@@ -231,7 +232,7 @@ Partial Public NotInheritable Class MainForm2
         _watchStatusButton.Enabled = True
         _watchEditButton.Enabled = True
         btnRefresh.Enabled = True
-        _isClosing = False
+        _watchListLoading = False
     End Sub
 
     ''' <summary>

@@ -22,8 +22,8 @@ Partial Public NotInheritable Class MainForm2
     Dim _layoutWidth As Object = 1690
     Dim _isLoaded As Boolean = False
     Dim _isBusy As Boolean = False
-    Dim _isPaused As Boolean = False
-    Dim _isClosing As Boolean = False
+    Dim _holdingsLoading As Boolean = False
+    Dim _watchListLoading As Boolean = False
     Public ScrollRow As Integer = -1
     Dim _indexRefreshThread As Threading.Thread
     Dim _holdingsThread As Threading.Thread
