@@ -3,44 +3,43 @@ Imports System.Threading
 Partial Public NotInheritable Class MainForm2
    Inherits Form
 
-#Region "UI"
-
    Private Sub ApplyLayout()
 
       ' Each row places its controls from the right edge, stepping left by this width plus 5
-      ' pixels. The n-th control gets Left = width - n*dr - (40 + 5n). With a width of 800 and dr
-      ' of 100, that gives 655, 550, 445 and so on, down to 25 for the seventh.
-      Dim dr As Integer = _holdingsRefreshButton.Width
+      ' pixels. The n-th control gets Left = width - n*buttonWidth - (40 + 5n). With a width of
+      ' 800 and buttonWidth of 100, that gives 655, 550, 445 and so on, down to 25 for the
+      ' seventh.
+      Dim buttonWidth As Integer = _holdingsRefreshButton.Width
 
-      _holdingsRefreshButton.Left = Me.Width - dr - 45
+      _holdingsRefreshButton.Left = Me.Width - buttonWidth - 45
 
-      _holdingsEditButton.Left = Me.Width - (dr * 2) - 50
+      _holdingsEditButton.Left = Me.Width - (buttonWidth * 2) - 50
 
-      _holdingsStatusButton.Left = Me.Width - (dr * 3) - 55
+      _holdingsStatusButton.Left = Me.Width - (buttonWidth * 3) - 55
 
-      _holdingsDeleteButton.Left = Me.Width - (dr * 4) - 60
+      _holdingsDeleteButton.Left = Me.Width - (buttonWidth * 4) - 60
 
-      HoldingsDetailsButton.Left = Me.Width - (dr * 5) - 65
+      HoldingsDetailsButton.Left = Me.Width - (buttonWidth * 5) - 65
 
-      HoldingsNoteButton.Left = Me.Width - (dr * 6) - 70
+      HoldingsNoteButton.Left = Me.Width - (buttonWidth * 6) - 70
 
-      _holdingsAddButton.Left = Me.Width - (dr * 7) - 75
+      _holdingsAddButton.Left = Me.Width - (buttonWidth * 7) - 75
 
       ' The second row reuses the same seven offsets, so its controls line up with the first row
       ' column by column.
-      btnRefresh.Left = Me.Width - dr - 45
+      btnRefresh.Left = Me.Width - buttonWidth - 45
 
-      _watchEditButton.Left = Me.Width - (dr * 2) - 50
+      _watchEditButton.Left = Me.Width - (buttonWidth * 2) - 50
 
-      _watchStatusButton.Left = Me.Width - (dr * 3) - 55
+      _watchStatusButton.Left = Me.Width - (buttonWidth * 3) - 55
 
-      _watchEntryButton.Left = Me.Width - (dr * 4) - 60
+      _watchEntryButton.Left = Me.Width - (buttonWidth * 4) - 60
 
-      _watchDetailsButton.Left = Me.Width - (dr * 5) - 65
+      _watchDetailsButton.Left = Me.Width - (buttonWidth * 5) - 65
 
-      _watchNoteButton.Left = Me.Width - (dr * 6) - 70
+      _watchNoteButton.Left = Me.Width - (buttonWidth * 6) - 70
 
-      _watchAddButton.Left = Me.Width - (dr * 7) - 75
+      _watchAddButton.Left = Me.Width - (buttonWidth * 7) - 75
 
       ' Columns are rebuilt from default shares only when this comparison is non-zero. Otherwise
       ' the columns already present, including saved widths applied by LoadColumns, are left
@@ -175,10 +174,6 @@ Partial Public NotInheritable Class MainForm2
 
    End Sub
 
-#End Region
-
-#Region "Begin"
-
    ''' <summary>
    ''' Sets both lists to detail view with item tool tips and fills their columns, either from
    ''' default width shares or from saved comma-separated widths. The columns are cleared first, so
@@ -245,52 +240,53 @@ Partial Public NotInheritable Class MainForm2
       Else
 
          ' Each saved width belongs to the column added at the same position below. Since each
-         ' index is read directly, c needs at least fourteen entries and cp at least seven.
-         Dim c() As String = ReadSetting(StringTable.GetString(342392823), StringTable.GetString(342392375)).Split(New Char() {","c})
+         ' index is read directly, holdingsWidths needs at least fourteen entries and
+         ' watchListWidths at least seven.
+         Dim holdingsWidths() As String = ReadSetting(StringTable.GetString(342392823), StringTable.GetString(342392375)).Split(New Char() {","c})
 
-         Dim cp() As String = ReadSetting(StringTable.GetString(342392823), StringTable.GetString(342392275)).Split(New Char() {","c})
+         Dim watchListWidths() As String = ReadSetting(StringTable.GetString(342392823), StringTable.GetString(342392275)).Split(New Char() {","c})
 
-         _holdingsList.Columns.Add(StringTable.GetString(342392431), CInt(c(0)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.GetString(342392431), CInt(holdingsWidths(0)), HorizontalAlignment.Left)
 
-         _holdingsList.Columns.Add(StringTable.GetString(342392484), CInt(c(1)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.GetString(342392484), CInt(holdingsWidths(1)), HorizontalAlignment.Left)
 
-         _holdingsList.Columns.Add(StringTable.GetString(342392446), CInt(c(2)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.GetString(342392446), CInt(holdingsWidths(2)), HorizontalAlignment.Left)
 
-         _holdingsList.Columns.Add(StringTable.GetString(342392527), CInt(c(3)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.GetString(342392527), CInt(holdingsWidths(3)), HorizontalAlignment.Left)
 
-         _holdingsList.Columns.Add(StringTable.GetString(342392329), CInt(c(4)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.GetString(342392329), CInt(holdingsWidths(4)), HorizontalAlignment.Left)
 
-         _holdingsList.Columns.Add(StringTable.GetString(342392450), CInt(c(5)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.GetString(342392450), CInt(holdingsWidths(5)), HorizontalAlignment.Left)
 
-         _holdingsList.Columns.Add(StringTable.GetString(342392471), CInt(c(6)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.GetString(342392471), CInt(holdingsWidths(6)), HorizontalAlignment.Left)
 
-         _holdingsList.Columns.Add(StringTable.GetString(342392553), CInt(c(7)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.GetString(342392553), CInt(holdingsWidths(7)), HorizontalAlignment.Left)
 
-         _holdingsList.Columns.Add(StringTable.GetString(342392503), CInt(c(8)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.GetString(342392503), CInt(holdingsWidths(8)), HorizontalAlignment.Left)
 
-         _holdingsList.Columns.Add(StringTable.GetString(342392542), CInt(c(9)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.GetString(342392542), CInt(holdingsWidths(9)), HorizontalAlignment.Left)
 
-         _holdingsList.Columns.Add(StringTable.GetString(342392401), CInt(c(10)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.GetString(342392401), CInt(holdingsWidths(10)), HorizontalAlignment.Left)
 
-         _holdingsList.Columns.Add(StringTable.GetString(342392390), CInt(c(11)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.GetString(342392390), CInt(holdingsWidths(11)), HorizontalAlignment.Left)
 
-         _holdingsList.Columns.Add(StringTable.GetString(342392354), CInt(c(12)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.GetString(342392354), CInt(holdingsWidths(12)), HorizontalAlignment.Left)
 
-         _holdingsList.Columns.Add(StringTable.GetString(342392416), CInt(c(13)), HorizontalAlignment.Left)
+         _holdingsList.Columns.Add(StringTable.GetString(342392416), CInt(holdingsWidths(13)), HorizontalAlignment.Left)
 
-         _watchList.Columns.Add(StringTable.GetString(342392431), CInt(cp(0)), HorizontalAlignment.Left)
+         _watchList.Columns.Add(StringTable.GetString(342392431), CInt(watchListWidths(0)), HorizontalAlignment.Left)
 
-         _watchList.Columns.Add(StringTable.GetString(342392484), CInt(cp(1)), HorizontalAlignment.Left)
+         _watchList.Columns.Add(StringTable.GetString(342392484), CInt(watchListWidths(1)), HorizontalAlignment.Left)
 
-         _watchList.Columns.Add(StringTable.GetString(342392503), CInt(cp(2)), HorizontalAlignment.Left)
+         _watchList.Columns.Add(StringTable.GetString(342392503), CInt(watchListWidths(2)), HorizontalAlignment.Left)
 
-         _watchList.Columns.Add(StringTable.GetString(342392542), CInt(cp(3)), HorizontalAlignment.Left)
+         _watchList.Columns.Add(StringTable.GetString(342392542), CInt(watchListWidths(3)), HorizontalAlignment.Left)
 
-         _watchList.Columns.Add(StringTable.GetString(342392401), CInt(cp(4)), HorizontalAlignment.Left)
+         _watchList.Columns.Add(StringTable.GetString(342392401), CInt(watchListWidths(4)), HorizontalAlignment.Left)
 
-         _watchList.Columns.Add(StringTable.GetString(342392390), CInt(cp(5)), HorizontalAlignment.Left)
+         _watchList.Columns.Add(StringTable.GetString(342392390), CInt(watchListWidths(5)), HorizontalAlignment.Left)
 
-         _watchList.Columns.Add(StringTable.GetString(342392416), CInt(cp(6)), HorizontalAlignment.Left)
+         _watchList.Columns.Add(StringTable.GetString(342392416), CInt(watchListWidths(6)), HorizontalAlignment.Left)
 
       End If
 
@@ -349,11 +345,5 @@ Partial Public NotInheritable Class MainForm2
       Me.Invoke(New EventHandler(AddressOf RefreshIndexStrip), Me, EventArgs.Empty)
 
    End Sub
-
-#End Region
-
-#Region "Properties"
-
-#End Region
 
 End Class

@@ -158,7 +158,7 @@ Partial Public NotInheritable Class MainForm2
             My.Forms.QuoteLabel.ShowDialog()
             Return
         ElseIf itemName = StringTable.GetString(342390895) Then
-            My.Forms.PageListForm._rootPath = Mid(_holdingsList.FocusedItem.SubItems(0).Text, 1, 6)
+            My.Forms.PageListForm._fundCode = Mid(_holdingsList.FocusedItem.SubItems(0).Text, 1, 6)
             My.Forms.PageListForm.Text = StringTable.GetString(342390765) & _holdingsList.FocusedItem.SubItems(1).Text
             My.Forms.PageListForm.TopMost = True
             My.Forms.PageListForm.ShowDialog()
@@ -198,7 +198,7 @@ Partial Public NotInheritable Class MainForm2
             My.Forms.QuoteLabel.ShowDialog()
             Return
         ElseIf itemName = StringTable.GetString(342390895) Then
-            My.Forms.PageListForm._rootPath = Mid(_watchList.FocusedItem.SubItems(0).Text, 1, 6)
+            My.Forms.PageListForm._fundCode = Mid(_watchList.FocusedItem.SubItems(0).Text, 1, 6)
             My.Forms.PageListForm.Text = StringTable.GetString(342390765) & _watchList.FocusedItem.SubItems(1).Text
             My.Forms.PageListForm.TopMost = True
             My.Forms.PageListForm.ShowDialog()

@@ -2,7 +2,7 @@ Imports System.Windows.Forms.ListView
 
 Public Class PageListForm
 
-    Public _rootPath As String
+    Public _fundCode As String
 
     Public Sub New()
         InitializeComponent()
@@ -58,7 +58,7 @@ Public Class PageListForm
         Dim objHttp As Object = CreateObject(StringTable.GetString(342391085))
 
         CallByName(objXml, StringTable.GetString(342391832), CallType.Let, StringTable.GetString(342391849))
-        CallByName(objHttp, StringTable.GetString(342392189), CallType.Method, StringTable.GetString(342392072), StringTable.GetString(342385268) & _rootPath, True)
+        CallByName(objHttp, StringTable.GetString(342392189), CallType.Method, StringTable.GetString(342392072), StringTable.GetString(342385268) & _fundCode, True)
         CallByName(objHttp, StringTable.GetString(342391947), CallType.Method, New Object() {Nothing})
 
         '로딩이 길어질 경우 뻗어보이는 현상 방지.
