@@ -33,7 +33,7 @@ Partial Class DigitEntryForm
         Me.ResultInput = New System.Windows.Forms.TextBox()
         Me.ResultLabel = New System.Windows.Forms.Label()
         Me.FooterPanel = New System.Windows.Forms.Panel()
-        Me.ClearButton = New System.Windows.Forms.Button()
+        Me.OkButton = New System.Windows.Forms.Button()
         Me.CancelButtonControl = New System.Windows.Forms.Button()
         Me.HeaderPanel.SuspendLayout()
         Me.FooterPanel.SuspendLayout()
@@ -134,7 +134,7 @@ Partial Class DigitEntryForm
         '
         'FooterPanel
         '
-        Me.FooterPanel.Controls.Add(Me.ClearButton)
+        Me.FooterPanel.Controls.Add(Me.OkButton)
         Me.FooterPanel.Controls.Add(Me.CancelButtonControl)
         Me.FooterPanel.Dock = System.Windows.Forms.DockStyle.Bottom
         Me.FooterPanel.Location = New System.Drawing.Point(0, 196)
@@ -142,15 +142,15 @@ Partial Class DigitEntryForm
         Me.FooterPanel.Size = New System.Drawing.Size(462, 47)
         Me.FooterPanel.TabIndex = 10
         '
-        'ClearButton
+        'OkButton
         '
-        Me.ClearButton.DialogResult = System.Windows.Forms.DialogResult.OK
-        Me.ClearButton.Location = New System.Drawing.Point(258, 3)
-        Me.ClearButton.Name = "ClearButton"
-        Me.ClearButton.Size = New System.Drawing.Size(90, 35)
-        Me.ClearButton.TabIndex = 7
-        Me.ClearButton.Text = "&Ok"
-        Me.ClearButton.UseVisualStyleBackColor = True
+        Me.OkButton.DialogResult = System.Windows.Forms.DialogResult.OK
+        Me.OkButton.Location = New System.Drawing.Point(258, 3)
+        Me.OkButton.Name = "OkButton"
+        Me.OkButton.Size = New System.Drawing.Size(90, 35)
+        Me.OkButton.TabIndex = 7
+        Me.OkButton.Text = "&Ok"
+        Me.OkButton.UseVisualStyleBackColor = True
         '
         'CancelButtonControl
         '
@@ -164,7 +164,7 @@ Partial Class DigitEntryForm
         '
         'DigitEntryForm
         '
-        Me.AcceptButton = Me.ClearButton
+        Me.AcceptButton = Me.OkButton
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
         Me.CancelButton = Me.CancelButtonControl
         Me.ClientSize = New System.Drawing.Size(462, 243)
@@ -195,7 +195,7 @@ Partial Class DigitEntryForm
     Friend WithEvents HeaderPanel As Panel
     Friend WithEvents FooterPanel As Panel
     Friend WithEvents CancelButtonControl As Button
-    Friend WithEvents ClearButton As Button
+    Friend WithEvents OkButton As Button
     Friend WithEvents ResultInput As TextBox
     Friend WithEvents ResultLabel As Label
 End Class

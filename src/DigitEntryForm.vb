@@ -14,7 +14,7 @@ Public NotInheritable Class DigitEntryForm
     ''' Also runs on Ok and on Enter (AcceptButton), so sizes are recomputed from MainForm2 each
     ''' time.
     ''' </summary>
-    Private Sub ChangeFontSize() Handles ClearButton.Click
+    Private Sub ChangeFontSize() Handles OkButton.Click
         If MainForm2._scaleFactor <= 1 Then
             Me.Font = New Font("Segoe UI", CSng(MainForm2.BaseFontSize))
             FirstInput.Font = New Font("Segoe UI", Me.Font.Size)

@@ -92,7 +92,7 @@ Partial Public NotInheritable Class MainForm2
         ' The value field is made read-only before it is filled with column 0; column 6 fills the
         ' data field.
         My.Forms.SettingsForm.NumericInput.ReadOnly = True
-        My.Forms.SettingsForm.Message = _watchList.FocusedItem.SubItems(0).Text
+        My.Forms.SettingsForm.EntryCode = _watchList.FocusedItem.SubItems(0).Text
         My.Forms.SettingsForm.NumericInput.Text = _watchList.FocusedItem.SubItems(0).Text
         My.Forms.SettingsForm.ValueTextBox.Text = _watchList.FocusedItem.SubItems(6).Text
         Try

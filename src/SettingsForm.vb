@@ -1,12 +1,12 @@
 Public Class SettingsForm
-    Public Message As String
+    Public EntryCode As String
 
     Public Sub New()
         InitializeComponent()
         AddHandler OkButton.Click, AddressOf OkButton_Click
     End Sub
 
-    Private Sub LabelComponents_Resize(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub SettingsForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         CambiarTamanioLetra()
 
     End Sub
@@ -41,12 +41,12 @@ Public Class SettingsForm
     End Sub
 
     ''' <summary>
-    ''' Writes the text back as the first child text of the watch-list entry whose code is Message,
-    ''' saves the watch list, refreshes it and closes.
+    ''' Writes the text back as the first child text of the watch-list entry whose code is
+    ''' EntryCode, saves the watch list, refreshes it and closes.
     ''' </summary>
     Private Sub OkButton_Click(sender As Object, e As EventArgs)
         For Each node As Xml.XmlNode In MainForm2.Document.DocumentElement.ChildNodes
-            If node.Attributes(StringTable.GetString(342391290)).Value = Message Then
+            If node.Attributes(StringTable.GetString(342391290)).Value = EntryCode Then
                 If node.FirstChild Is Nothing Then
                     node.InnerText = ValueTextBox.Text
                 Else

@@ -9,7 +9,7 @@ Public Class DialogTests
     <Fact>
     Public Sub EntryDialogOkClosesWithOk()
         Using dialog As New DigitEntryForm()
-            SettingsStoreTests.Click(dialog.ClearButton)
+            SettingsStoreTests.Click(dialog.OkButton)
             Assert.Equal(DialogResult.OK, dialog.DialogResult)
         End Using
     End Sub

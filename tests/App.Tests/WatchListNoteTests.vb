@@ -15,7 +15,7 @@ Public Class WatchListNoteTests
         main.Document = New XmlDocument()
         main.Document.LoadXml("<appControl />")
         Using dialog As New SettingsForm()
-            dialog.Message = "000001"
+            dialog.EntryCode = "000001"
             dialog.ValueTextBox.Text = "watch"
             SettingsStoreTests.Click(dialog.OkButton)
         End Using
